@@ -110,7 +110,7 @@ ExitLoop4:
                     LotsSpace2 = Trim(Mid(rec, 34, 1))
                     If LaneNo2 = "" Then LaneNo2 = "0"
                     If LotsSpace2 = "" Then LotsSpace2 = "0"
-                    lanestr = "insert into tblnetsimlaneinfo values(" & FromNode & "," & ToNode & "," & LaneType2 & "," & LotsSpace2 & "," & LaneNo2 & ")"
+                    lanestr = "insert into tblnetsimlaneinfo values(" & FromNode & "," & ToNode & "," & LaneType2 & "," & LaneNo2 & "," & LotsSpace2 & ")"
                     dbs.Execute(lanestr)
                 Else
                     ' Type 19 links take their Type from column 26, and their lane fields go to

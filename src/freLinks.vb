@@ -140,7 +140,7 @@ Module freLinks
 			Next cntInt
 			FileClose(100)
 			' Share of runs finished, e.g. run 3 of 4 gives 75.
-			frmCorOutMain.DefInstance.prgCaption.Text = "FreLink: " & Str(CShort(runId / runs * 100)) & "% completed"
+			frmCorOutMain.DefInstance.prgCaption.Text = "FreLink: " & Microsoft.VisualBasic.Str(CShort(runId / runs * 100)) & "% completed"
 			frmCorOutMain.DefInstance.prgBar1.Value = runId
 			frmCorOutMain.DefInstance.prgCaption.Refresh()
 			frmCorOutMain.DefInstance.prgBar1.Refresh()

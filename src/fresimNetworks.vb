@@ -120,7 +120,7 @@ Module fresimNetworks
 			Next cntInt
 			FileClose(100)
 			' Share of runs finished, e.g. run 2 of 8 gives 25.
-			frmCorOutMain.DefInstance.prgCaption.Text = "FresimNetwork: " & Str(CShort(runId / runs * 100)) & "% completed"
+			frmCorOutMain.DefInstance.prgCaption.Text = "FresimNetwork: " & Microsoft.VisualBasic.Str(CShort(runId / runs * 100)) & "% completed"
 			frmCorOutMain.DefInstance.prgBar1.Value = runId
 			frmCorOutMain.DefInstance.prgCaption.Refresh()
 			frmCorOutMain.DefInstance.prgBar1.Refresh()
