@@ -26,7 +26,7 @@ Public Class ProjectTests
         Return mdb
     End Function
 
-    Private Shared Function Find(ByVal nodes As TreeNodeCollection, ByVal tag As String) As TreeNode
+    Public Shared Function Find(ByVal nodes As TreeNodeCollection, ByVal tag As String) As TreeNode
         For Each n As TreeNode In nodes
             If CStr(n.Tag) = tag Then Return n
             Dim inner As TreeNode = Find(n.Nodes, tag)
