@@ -55,4 +55,33 @@ Public Class ProjectTests
         Next
         Assert.Equal(13L, Scalar(mdb, "select count(*) from tblSelected where selected"))
     End Sub
+    <Fact>
+    Public Sub TreeShowsTheLoadedModulesOnlyAndTheDetailsOfAPoint()
+        NewProject(Sub(f)
+                       Assert.NotNull(Find(f.coroutTree.Nodes, "tblNetPerson:PersonTrips"))
+                       Assert.Null(Find(f.coroutTree.Nodes, "tblNetLink:VehTrips"))
+                       Assert.Equal(1, f.coroutTree.Nodes(0).Nodes.Count)
+                       f.coroutTree.SelectedNode = Find(f.coroutTree.Nodes, "tblNetPerson:PersonTrips")
+                       Assert.Equal("Person Trips-person-trips", f.lblNameUnit.Text)
+                       Assert.NotEqual("", f.lblDefn.Text)
+                   End Sub, "NetPerson")
+    End Sub
+
+    <Fact>
+    Public Sub LaneModuleReadsEachLaneOfTheQueueTable()
+        Dim mdb As String = NewProject(Sub(f)
+                                           ' The largest maximum queue of lane 1 of link (101, 102) in interval 1 was 7, in run 1.
+                                           f.tsdataview.SelectedIndex = 1
+                                           f.statsBar.Buttons(1).Pushed = True
+                                           f.coroutTree.SelectedNode = Find(f.coroutTree.Nodes, "tblNetLane:MaxQueue")
+                                           Dim grid As DataTable = CType(f.statsGrid.DataSource, DataTable)
+                                           Assert.Equal({101L, 102L, CByte(1), "T", " 7"}, {grid.Rows(0)(0), grid.Rows(0)(1), grid.Rows(0)(2), grid.Rows(0)(3), grid.Rows(0)("0-900 Sec")})
+                                           Assert.True(grid.Columns.Contains("900-1800 Sec"))
+                                       End Sub, "NetLane")
+        ' Run 1, link (101, 102), period 1: two through lanes, then a left pocket.
+        Assert.Equal("1 T 1.74 7|2 T 1.29 5|3 L 1.1 5", Scalar(mdb, "select group_concat(Lane || ' ' || Name || ' ' || round(AvgQueue, 2) || ' ' || cast(MaxQueue as int), '|') from " &
+                                                                "(select * from tblNetLane where RunId=1 and IntervalId=1 and FromNode=101 and ToNode=102 order by Lane)"))
+        ' Link (102, 103) has two through lanes and a right pocket; periods 2 and 3 have specific rows.
+        Assert.Equal("TTR", Scalar(mdb, "select group_concat(Name, '') from (select Name from tblNetSpecificLane where RunId=3 and IntervalId=3 and FromNode=102 and ToNode=103 order by Lane)"))
+    End Sub
 End Class

@@ -1,0 +1,56 @@
+''' <summary>The start: the welcome screen before the main window, its recent projects, and help.</summary>
+Public Class StartTests
+    <Fact>
+    Public Sub WelcomeListsTheRecentProjectAndOpensIt()
+        Dim mdb As String = ProjectTests.NewProject(Sub(f)
+                                                    End Sub, "NetLink")
+        Start(OnForm(Of frmMain)(Sub(w)
+                                     For Each link As LinkLabel In {w.llblOpen, w.llblNew, w.llblExit, w.lblHelp}
+                                         Assert.True(link.Visible)
+                                     Next
+                                     ' New wrote the project into the recent list, first of the five slots.
+                                     Assert.True(File.Exists(w.ToolTip1.GetToolTip(w.llblPrj1)))
+                                     Assert.EndsWith("study.mdb", w.ToolTip1.GetToolTip(w.llblPrj1))
+                                     Assert.Equal("Project 2", w.llblPrj2.Text)
+                                     Raise(w.llblPrj1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(w.llblPrj1.Links(0)))
+                                 End Sub),
+              OnForm(Of frmCorOutMain)(Sub(f)
+                                           Assert.Same(f, frmCorOutMain.DefInstance)
+                                           Assert.Same(f.rptSheet1, f.dataSheet)
+                                           Assert.Same(f.TabPage3, f.rptSheet3.Parent)
+                                           Assert.Equal("Output Statistics", f.coroutTree.Nodes(0).Text)
+                                           Assert.NotNull(ProjectTests.Find(f.coroutTree.Nodes, "tblNetLink:VehTrips"))
+                                           Assert.Equal(4, f.netSimLinksSelected.Items.Count)
+                                           Assert.True(f.mnuPrj1.Enabled)
+                                           f.Close()
+                                       End Sub))
+    End Sub
+
+    ''' <summary>The file the viewer was started with, waiting for it a while.</summary>
+    Private Shared Function Viewed(ByVal record As String) As String
+        For i As Integer = 1 To 50
+            If File.ReadAllText(record) <> "" Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Viewed = File.ReadAllText(record).Trim()
+        File.WriteAllText(record, "")
+    End Function
+
+    <Fact>
+    Public Sub HelpOnTheWelcomeScreenAndInTheMenuOpensTheHelpFile()
+        Dim record As String = Path.GetTempFileName()
+        Dim viewer As String = Path.GetTempFileName()
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$@"" > " & record & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        ProjectTests.NewProject(Sub(f) f.mnuHelpContent.PerformClick(), "NetLink")
+        Assert.Equal("COROUTHelp.chm", Viewed(record))
+        Start(OnForm(Of frmMain)(Sub(w)
+                                     Raise(w.lblHelp, "OnClick", EventArgs.Empty)
+                                     Raise(w.llblPrj1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(w.llblPrj1.Links(0)))
+                                 End Sub),
+              OnForm(Of frmCorOutMain)(Sub(f) f.Close()))
+        Assert.Equal("COROUTHelp.chm", Viewed(record))
+        Assert.True(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "COROUTHelp.chm")))
+    End Sub
+End Class
