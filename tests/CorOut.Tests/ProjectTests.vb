@@ -84,4 +84,17 @@ Public Class ProjectTests
         ' Link (102, 103) has two through lanes and a right pocket; periods 2 and 3 have specific rows.
         Assert.Equal("TTR", Scalar(mdb, "select group_concat(Name, '') from (select Name from tblNetSpecificLane where RunId=3 and IntervalId=3 and FromNode=102 and ToNode=103 order by Lane)"))
     End Sub
+    <Fact>
+    Public Sub ViewDataListsTheRunValuesOfAGridCell()
+        NewProject(Sub(f)
+                       f.tsdataview.SelectedIndex = 1
+                       f.statsBar.Buttons(2).Pushed = True
+                       f.coroutTree.SelectedNode = Find(f.coroutTree.Nodes, "tblNetLink:VehTrips")
+                       Dim cell As Drawing.Rectangle = f.statsGrid.GetCellBounds(0, 2)
+                       Raise(f.statsGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0))
+                       f.mnuViewData.PerformClick()
+                       Assert.Equal("  185" & vbCrLf & "  176" & vbCrLf & "  160" & vbCrLf, frmViewData.DefInstance.RichTextBox1.Text.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
+                       frmViewData.DefInstance.Close()
+                   End Sub, "NetLink")
+    End Sub
 End Class

@@ -74,4 +74,20 @@ Public Class ReportTests
         Assert.StartsWith("""( 101,  102)"",""Vehicle Trips"","" 173.67"",""  12.66"",", csv(2))
         Assert.StartsWith("( 101,  102)" & vbTab & "Vehicle Trips" & vbTab & " 173.67" & vbTab & "  12.66" & vbTab, tabs(2))
     End Sub
+    <Fact>
+    Public Sub TemplateSavedFromOneProjectRebuildsTheReportInAnother()
+        Dim template As String = Path.Combine(Path.GetDirectoryName(SampleList()), "trips.xml")
+        ProjectTests.NewProject(Sub(f)
+                                    VehicleTripsReport(f)
+                                    Act(Sub() f.mnuTemplateSave.PerformClick(), Pick(template))
+                                End Sub, "NetLink")
+        ProjectTests.NewProject(Sub(f)
+                                    Act(Sub() f.mnuTemplateOpen.PerformClick(), Pick(template))
+                                    Assert.Equal("Vehicle Trips", f.dpBox.Items(0).Text)
+                                    Assert.Equal(4, f.linkBox.Items.Count)
+                                    f.tsdataview.SelectedIndex = 2
+                                    f.showBtn.PerformClick()
+                                    Assert.Equal({"0-900 Sec", "Avg", " 173.67", "900-1800 Sec", "  10.82"}, {Cell(f.rptSheet1, 1, 3), Cell(f.rptSheet1, 2, 3), Cell(f.rptSheet1, 3, 3), Cell(f.rptSheet1, 1, 5), Cell(f.rptSheet1, 6, 6)})
+                                End Sub, "NetLink")
+    End Sub
 End Class
