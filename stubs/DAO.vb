@@ -8,7 +8,6 @@ Imports Mono.Data.Sqlite
 Namespace Global.DAO
 
     Public Enum RecordsetTypeEnum
-        dbOpenTable = 1
         dbOpenDynaset = 2
     End Enum
 
@@ -96,16 +95,16 @@ Namespace Global.DAO
         Friend Sub New(ByVal db As Database, ByVal source As String)
             mDb = db
             If source.Trim().Contains(" ") Then
-                mRows = Query(source, Nothing)
+                mRows = Query(source)
             Else
                 mTable = source.Trim()
-                mRows = Query("SELECT rowid AS rowid_, * FROM [" & mTable & "]", Nothing)
+                mRows = Query("SELECT rowid AS rowid_, * FROM [" & mTable & "]")
             End If
             MoveFirst()
         End Sub
 
         ' Runs a query and keeps its column names and declared types.
-        Private Function Query(ByVal sql As String, ByVal criteria As String) As List(Of Object())
+        Private Function Query(ByVal sql As String) As List(Of Object())
             Dim reader As SqliteDataReader = JetSql.Command(mDb.Conn, JetSql.Translate(sql), New Object() {}).ExecuteReader()
             mColumns.Clear()
             mTypes.Clear()
@@ -186,7 +185,7 @@ Namespace Global.DAO
 
         Private Sub MoveTo(ByVal position As Integer)
             mPosition = position
-            mCurrent = If(position >= 0 AndAlso position < mRows.Count, mRows(position), Nothing)
+            mCurrent = If(position >= 0 AndAlso position < mRows.Count, mRows(position))
         End Sub
 
         Public Sub MoveFirst()
@@ -203,7 +202,7 @@ Namespace Global.DAO
 
         ' Finds the first row of the table that meets the criteria, rows added here included.
         Public Sub FindFirst(ByVal criteria As String)
-            Dim found As List(Of Object()) = Query("SELECT rowid AS rowid_, * FROM [" & mTable & "] WHERE " & criteria & " ORDER BY rowid LIMIT 1", Nothing)
+            Dim found As List(Of Object()) = Query("SELECT rowid AS rowid_, * FROM [" & mTable & "] WHERE " & criteria & " ORDER BY rowid LIMIT 1")
             If found.Count > 0 Then mCurrent = found(0)
         End Sub
 
