@@ -185,7 +185,7 @@ Namespace Global.DAO
 
         Private Sub MoveTo(ByVal position As Integer)
             mPosition = position
-            mCurrent = If(position >= 0 AndAlso position < mRows.Count, mRows(position))
+            mCurrent = If(position >= 0 AndAlso position < mRows.Count, mRows(position), Nothing)
         End Sub
 
         Public Sub MoveFirst()
