@@ -1,19 +1,19 @@
 ''' <summary>The start: the welcome screen before the main window, its recent projects, and help.</summary>
 Public Class StartTests
     <Fact>
-    Public Sub WelcomeListsTheRecentProjectAndOpensIt()
+    Public Sub WelcomeListsTheRecentProjectsAndOpensOneThatExists()
         Dim mdb As String = ProjectTests.NewProject(Sub(f)
                                                     End Sub, "NetLink")
+        File.WriteAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RecentPrj.log"), {"/nowhere/gone.mdb", "01/01/2026", mdb, "02/01/2026"})
         Start(OnForm(Of frmMain)(Sub(w)
                                      For Each link As LinkLabel In {w.llblOpen, w.llblNew, w.llblExit, w.lblHelp}
                                          Assert.True(link.Visible)
                                      Next
-                                     ' New wrote the project into the recent list, first of the five slots.
-                                     Assert.True(File.Exists(w.ToolTip1.GetToolTip(w.llblPrj1)))
-                                     Assert.EndsWith("study.mdb", w.ToolTip1.GetToolTip(w.llblPrj1))
-                                     Assert.Equal("Project 2", w.llblPrj2.Text)
+                                     Assert.Equal({"gone", "study", "Project 3"}, {w.llblPrj1.Text, w.llblPrj2.Text, w.llblPrj3.Text})
                                      Raise(w.llblPrj1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(w.llblPrj1.Links(0)))
                                  End Sub),
+              Press("OK"),
+              OnForm(Of frmMain)(Sub(w) Raise(w.llblPrj2, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(w.llblPrj2.Links(0)))),
               OnForm(Of frmCorOutMain)(Sub(f)
                                            Assert.Same(f, frmCorOutMain.DefInstance)
                                            Assert.Same(f.rptSheet1, f.dataSheet)
@@ -21,9 +21,26 @@ Public Class StartTests
                                            Assert.Equal("Output Statistics", f.coroutTree.Nodes(0).Text)
                                            Assert.NotNull(ProjectTests.Find(f.coroutTree.Nodes, "tblNetLink:VehTrips"))
                                            Assert.Equal(4, f.netSimLinksSelected.Items.Count)
-                                           Assert.True(f.mnuPrj1.Enabled)
+                                           Assert.Equal(Path.GetDirectoryName(mdb) & "\" & Path.GetFileName(mdb), f.mnuPrj1.Text)
                                            f.Close()
                                        End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub FileMenuClosesOpensAndReopensProjects()
+        Dim first As String = ProjectTests.NewProject(Sub(f)
+                                                      End Sub, "NetLink", "FreLink")
+        ProjectTests.NewProject(Sub(f)
+                                    f.mnuClose.PerformClick()
+                                    Assert.Equal("COROUT: No project is open", f.Text)
+                                    Assert.Equal(0, f.coroutTree.Nodes.Count)
+                                    Act(Sub() f.mnuOpen.PerformClick(), Pick(first))
+                                    Assert.Equal(3, f.freSimLinksSelected.Items.Count)
+                                    Assert.Equal(2, f.coroutTree.Nodes(0).Nodes.Count)
+                                    ' The project opened before is second in the recent list.
+                                    f.mnuPrj2.PerformClick()
+                                    Assert.Equal(1, f.coroutTree.Nodes(0).Nodes.Count)
+                                End Sub, "NetLink")
     End Sub
 
     ''' <summary>The file the viewer was started with, waiting for it a while.</summary>
