@@ -162,7 +162,7 @@ Module netLanes
     ''' </summary>
     Private Sub readLaneTable(ByVal rs As DAO.Recordset, ByVal names As Collection, ByVal RunNo As Integer, ByVal intervalId As Integer)
         Dim summaryIn, lanes As String
-        Dim k As Integer
+        Dim k, fromNode, toNode As Integer
         Do Until EOF(100)
             summaryIn = LineInput(100)
             If InStr(summaryIn, laneHeading) <> 0 Then
@@ -170,13 +170,15 @@ Module netLanes
                     summaryIn = LineInput(100)
                     If InStr(summaryIn, "(") = 2 Then
                         If Mid(summaryIn, 3, 1) <> "8" Then
-                            lanes = names(CInt(Trim(Mid(summaryIn, 3, 4))) & "," & CInt(Trim(Mid(summaryIn, 8, 4))))
+                            fromNode = CInt(Trim(Mid(summaryIn, 3, 4)))
+                            toNode = CInt(Trim(Mid(summaryIn, 8, 4)))
+                            lanes = names(fromNode & "," & toNode)
                             For k = 1 To 7
                                 If Trim(Mid(summaryIn, 56 + 5 * (k - 1), 5)) <> "" Then
                                     With rs
                                         .AddNew()
-                                        .Fields("FromNode").Value = CInt(Trim(Mid(summaryIn, 3, 4)))
-                                        .Fields("ToNode").Value = CInt(Trim(Mid(summaryIn, 8, 4)))
+                                        .Fields("FromNode").Value = fromNode
+                                        .Fields("ToNode").Value = toNode
                                         .Fields("RunId").Value = RunNo
                                         .Fields("IntervalId").Value = intervalId
                                         .Fields("Lane").Value = k

@@ -186,10 +186,9 @@ Namespace Global.System.Data.OleDb
                 Dim pivotCol As String = pivot.Groups(3).Value
                 sql = sql.Substring(pivot.Groups(2).Index, pivot.Groups(2).Length)
                 Dim from As Integer = TopLevel(sql, "\bFROM\b")
-                Dim groupBy As Integer = TopLevel(sql, "\bGROUP\s+BY\b")
-                Dim groupList As String = Regex.Replace(sql.Substring(groupBy), "^GROUP\s+BY", "", RegexOptions.IgnoreCase).Trim()
+                Dim groups As String = GroupList(sql)
                 sql = sql.Substring(0, from).TrimEnd() & ", " & pivotCol & ", " & valueExpr & " " & sql.Substring(from) & _
-                      ", " & pivotCol & " ORDER BY " & groupList & ", " & pivotCol
+                      ", " & pivotCol & " ORDER BY " & groups & ", " & pivotCol
             End If
             sql = AliasExpressions(sql)
             Dim result As DataTable = Load(Command(conn, sql, values))
@@ -299,12 +298,16 @@ Namespace Global.System.Data.OleDb
                 End If
             Next
             Dim result As String = sql.ToString()
-            Dim groupBy As Integer = TopLevel(result, "\bGROUP\s+BY\b")
-            If groupBy < result.Length AndAlso TopLevel(result, "\bORDER\s+BY\b") = result.Length _
+            If GroupList(result) <> "" AndAlso TopLevel(result, "\bORDER\s+BY\b") = result.Length _
                     AndAlso Not Regex.IsMatch(Mask(result), "\bPIVOT\b", RegexOptions.IgnoreCase) Then
-                result = result.TrimEnd() & " ORDER BY " & Regex.Replace(result.Substring(groupBy), "^GROUP\s+BY", "", RegexOptions.IgnoreCase).Trim()
+                result = result.TrimEnd() & " ORDER BY " & GroupList(result)
             End If
             Return result
+        End Function
+
+        ' The columns of the statement's outer GROUP BY clause, or "" when it has none.
+        Private Function GroupList(ByVal sql As String) As String
+            Return Regex.Replace(sql.Substring(TopLevel(sql, "\bGROUP\s+BY\b")), "^GROUP\s+BY", "", RegexOptions.IgnoreCase).Trim()
         End Function
 
         ' Names unaliased expressions of the outer select list Expr1000, Expr1001… by position.
