@@ -84,9 +84,9 @@ Partial Class frmMain
         'GroupBox1
         '
         Me.GroupBox1.BackColor = System.Drawing.Color.DarkGray
+        Me.GroupBox1.Controls.Add(Me.Panel2)
         Me.GroupBox1.Controls.Add(Me.Panel6)
         Me.GroupBox1.Controls.Add(Me.Panel1)
-        Me.GroupBox1.Controls.Add(Me.Panel2)
         Me.GroupBox1.Controls.Add(Me.Panel4)
         Me.GroupBox1.Controls.Add(Me.Panel3)
         Me.GroupBox1.Controls.Add(Me.lblHelp)
@@ -132,6 +132,7 @@ Partial Class frmMain
         'Panel1
         '
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel1.Controls.Add(Me.Panel5)
         Me.Panel1.Controls.Add(Me.lblPrjMod5)
         Me.Panel1.Controls.Add(Me.llblPrj4)
         Me.Panel1.Controls.Add(Me.lblPrjMod4)
@@ -142,7 +143,6 @@ Partial Class frmMain
         Me.Panel1.Controls.Add(Me.llblPrj1)
         Me.Panel1.Controls.Add(Me.lblPrjMod1)
         Me.Panel1.Controls.Add(Me.Label1)
-        Me.Panel1.Controls.Add(Me.Panel5)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Left
         Me.Panel1.Location = New System.Drawing.Point(0, 18)
         Me.Panel1.Name = "Panel1"
@@ -266,10 +266,10 @@ Partial Class frmMain
         'Panel4
         '
         Me.Panel4.BackColor = System.Drawing.Color.DarkGray
-        Me.Panel4.Controls.Add(Me.PictureBox1)
         Me.Panel4.Controls.Add(Me.llblOpen)
         Me.Panel4.Controls.Add(Me.llblNew)
         Me.Panel4.Controls.Add(Me.llblExit)
+        Me.Panel4.Controls.Add(Me.PictureBox1)
         Me.Panel4.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel4.Location = New System.Drawing.Point(0, 61)
         Me.Panel4.Name = "Panel4"
@@ -300,6 +300,7 @@ Partial Class frmMain
         Me.llblOpen.Name = "llblOpen"
         Me.llblOpen.Size = New System.Drawing.Size(144, 86)
         Me.llblOpen.TabIndex = 0
+        Me.llblOpen.Text = "Open"
         '
         'llblNew
         '
@@ -312,6 +313,7 @@ Partial Class frmMain
         Me.llblNew.Name = "llblNew"
         Me.llblNew.Size = New System.Drawing.Size(112, 86)
         Me.llblNew.TabIndex = 0
+        Me.llblNew.Text = "New"
         '
         'llblExit
         '
@@ -324,6 +326,7 @@ Partial Class frmMain
         Me.llblExit.Name = "llblExit"
         Me.llblExit.Size = New System.Drawing.Size(120, 86)
         Me.llblExit.TabIndex = 0
+        Me.llblExit.Text = "Exit"
         '
         'Panel3
         '

@@ -56,8 +56,9 @@ Public Module Gui
                                    End If
                                    If clock.Elapsed.TotalSeconds > 120 AndAlso failure Is Nothing Then
                                        failure = New TimeoutException("no answer for step " & index & "; open: " & String.Join(", ", Array.ConvertAll(forms, Function(f As Form) f.Name & "/" & f.Text)))
-                                       CloseAll()
                                    End If
+                                   ' After a failure, a window that opens later (the main window after the welcome screen) is closed too.
+                                   If failure IsNot Nothing Then CloseAll()
                                End Sub
         timer.Start()
         Try

@@ -4,12 +4,21 @@ Public Class StartTests
     Public Sub WelcomeListsTheRecentProjectsAndOpensOneThatExists()
         Dim mdb As String = ProjectTests.NewProject(Sub(f)
                                                     End Sub, "NetLink")
-        File.WriteAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RecentPrj.log"), {"/nowhere/gone.mdb", "01/01/2026", mdb, "02/01/2026"})
+        File.WriteAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RecentPrj.log"), {"/nowhere/gone.mdb", "01/01/2026", mdb, "02/01/2026", "/nowhere/p3.mdb", "", "/nowhere/p4.mdb", "", "/nowhere/p5.mdb", ""})
         Start(OnForm(Of frmMain)(Sub(w)
-                                     For Each link As LinkLabel In {w.llblOpen, w.llblNew, w.llblExit, w.lblHelp}
-                                         Assert.True(link.Visible)
+                                     ' What a mouse meets at the centre of each link is that link, showing its name.
+                                     For Each link As LinkLabel In {w.llblOpen, w.llblNew, w.llblExit}
+                                         Assert.Same(link, w.Panel4.GetChildAtPoint(New Drawing.Point(link.Left + link.Width \ 2, link.Top + link.Height \ 2)))
+                                         Assert.Equal(link.Name.Substring(4), link.Text)
                                      Next
-                                     Assert.Equal({"gone", "study", "Project 3"}, {w.llblPrj1.Text, w.llblPrj2.Text, w.llblPrj3.Text})
+                                     ' Each filled slot has room in its panel once the panels are laid out as on screen.
+                                     w.GroupBox1.PerformLayout()
+                                     w.Panel1.PerformLayout()
+                                     For Each slot As LinkLabel In {w.llblPrj1, w.llblPrj2, w.llblPrj3, w.llblPrj4, w.llblPrj5}
+                                         Dim seen As Drawing.Rectangle = Drawing.Rectangle.Intersect(slot.Bounds, slot.Parent.ClientRectangle)
+                                         Assert.True(seen.Width > 0 AndAlso seen.Height > 0, slot.Text)
+                                     Next
+                                     Assert.Equal({"gone", "study", "p5"}, {w.llblPrj1.Text, w.llblPrj2.Text, w.llblPrj5.Text})
                                      Raise(w.llblPrj1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(w.llblPrj1.Links(0)))
                                  End Sub),
               Press("OK"),
