@@ -85,6 +85,48 @@ Public Class ProjectTests
         Assert.Equal("TTR", Scalar(mdb, "select group_concat(Name, '') from (select Name from tblNetSpecificLane where RunId=3 and IntervalId=3 and FromNode=102 and ToNode=103 order by Lane)"))
     End Sub
     <Fact>
+    Public Sub LinkSelectionFiltersTheGridAndSortsTheAvailableLinks()
+        NewProject(Sub(f)
+                       Dim rowsOf205 As Func(Of Integer) = Function()
+                                                               f.tsdataview.SelectedIndex = 1
+                                                               Raise(f.statsBar, "OnButtonClick", New ToolBarButtonClickEventArgs(f.statsBar.Buttons(2)))
+                                                               f.tsdataview.SelectedIndex = 0
+                                                               Return CType(f.statsGrid.DataSource, DataTable).Select("[From Node] = 205").Length
+                                                           End Function
+                       f.statsBar.Buttons(2).Pushed = True
+                       f.coroutTree.SelectedNode = Find(f.coroutTree.Nodes, "tblFreLink:Volume")
+                       Assert.Equal(1, rowsOf205())
+                       f.freSimLinksSelected.SelectedItem = "( 205, 202)"
+                       f.cmdRemoveFre.PerformClick()
+                       Assert.Equal(0, rowsOf205())
+                       f.freSimLinksAvailable.SelectedIndex = 0
+                       f.cmdAddFre.PerformClick()
+                       Assert.Equal(1, rowsOf205())
+                       f.cmdRmvAllNet.PerformClick()
+                       f.btnNetTNode.PerformClick()
+                       Dim toNodes As New List(Of String)
+                       For Each link As String In f.netSimLinksAvailable.Items
+                           toNodes.Add(Trim(Mid(link, 9, 10)))
+                       Next
+                       Assert.Equal({"101", "102", "102", "103"}, toNodes)
+                   End Sub, "NetLink", "FreLink")
+    End Sub
+
+    <Fact>
+    Public Sub CopyColumnPutsTheCellsOfAGridColumnOnTheClipboard()
+        NewProject(Sub(f)
+                       f.tsdataview.SelectedIndex = 1
+                       f.statsBar.Buttons(2).Pushed = True
+                       f.coroutTree.SelectedNode = Find(f.coroutTree.Nodes, "tblNetLink:VehTrips")
+                       Dim cell As Drawing.Rectangle = f.statsGrid.GetCellBounds(0, 2)
+                       Raise(f.statsGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0))
+                       f.mnuCopyCol.PerformClick()
+                       ' The averages of the vehicle trips in interval 1, one link a line.
+                       Assert.Equal(" 173.67" & vbCrLf & " 194" & vbCrLf & " 165.33" & vbCrLf & " 144.67" & vbCrLf, Clipboard.GetText())
+                   End Sub, "NetLink")
+    End Sub
+
+    <Fact>
     Public Sub ViewDataListsTheRunValuesOfAGridCell()
         NewProject(Sub(f)
                        f.tsdataview.SelectedIndex = 1
