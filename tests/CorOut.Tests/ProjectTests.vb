@@ -112,14 +112,19 @@ Public Class ProjectTests
                    End Sub, "NetLink", "FreLink")
     End Sub
 
+    ''' <summary>Shows the average vehicle trips of the NETSIM links and right-clicks the cell of link (101, 102) in interval 1.</summary>
+    Private Shared Sub RightClickTripsCell(ByVal f As frmCorOutMain)
+        f.tsdataview.SelectedIndex = 1
+        f.statsBar.Buttons(2).Pushed = True
+        f.coroutTree.SelectedNode = Find(f.coroutTree.Nodes, "tblNetLink:VehTrips")
+        Dim cell As Drawing.Rectangle = f.statsGrid.GetCellBounds(0, 2)
+        Raise(f.statsGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0))
+    End Sub
+
     <Fact>
     Public Sub CopyColumnPutsTheCellsOfAGridColumnOnTheClipboard()
         NewProject(Sub(f)
-                       f.tsdataview.SelectedIndex = 1
-                       f.statsBar.Buttons(2).Pushed = True
-                       f.coroutTree.SelectedNode = Find(f.coroutTree.Nodes, "tblNetLink:VehTrips")
-                       Dim cell As Drawing.Rectangle = f.statsGrid.GetCellBounds(0, 2)
-                       Raise(f.statsGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0))
+                       RightClickTripsCell(f)
                        f.mnuCopyCol.PerformClick()
                        ' The averages of the vehicle trips in interval 1, one link a line.
                        Assert.Equal(" 173.67" & vbCrLf & " 194" & vbCrLf & " 165.33" & vbCrLf & " 144.67" & vbCrLf, Clipboard.GetText())
@@ -129,11 +134,7 @@ Public Class ProjectTests
     <Fact>
     Public Sub ViewDataListsTheRunValuesOfAGridCell()
         NewProject(Sub(f)
-                       f.tsdataview.SelectedIndex = 1
-                       f.statsBar.Buttons(2).Pushed = True
-                       f.coroutTree.SelectedNode = Find(f.coroutTree.Nodes, "tblNetLink:VehTrips")
-                       Dim cell As Drawing.Rectangle = f.statsGrid.GetCellBounds(0, 2)
-                       Raise(f.statsGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0))
+                       RightClickTripsCell(f)
                        f.mnuViewData.PerformClick()
                        Assert.Equal("  185" & vbCrLf & "  176" & vbCrLf & "  160" & vbCrLf, frmViewData.DefInstance.RichTextBox1.Text.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
                        frmViewData.DefInstance.Close()
