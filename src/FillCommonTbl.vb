@@ -249,6 +249,7 @@ ExitLoop5:
         While Not EOF(1)
             buf = LineInput(1)
             buf = Trim(buf)
+            If buf = "" Then Continue While
             Dim rec As String
             rec = Left(buf, Len(buf) - 4)
             rec = rec & ".out"
@@ -308,9 +309,6 @@ ExitLoop7:
                         count = count + 1
                     End If
                 Next
-                ' count ended one past the last stored entry, so it now equals the number of
-                ' lengths read.
-                count = count - 1
                 ' The next line gives the increment in columns 25–28 (60 when blank), and the line
                 ' after gives tm_topcountpoint in columns 9–12 (0 when blank).
                 buf = LineInput(100)
@@ -331,6 +329,9 @@ ExitLoop7:
             End If
         End While
 ExitLoop3:
+        ' count ended one past the last stored entry, so it now equals the number of lengths
+        ' read, or 0 when the file has no type 3 card.
+        count = count - 1
         For i = 1 To count
             ' Each length is rounded down to a multiple of the increment, e.g. 950 with increment
             ' 60 becomes 900.

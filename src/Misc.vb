@@ -1717,7 +1717,7 @@ Module Misc
                 frm.laneGroupBox.Enabled = False
                 frm.linkGroupBox.Enabled = True
                 frm.linkGroupBox.Text = "Sections"
-            Case "tblNetMovement1", "tblNetMovement2", "tblNetMovement3"
+            Case "tblNetMovement1", "tblNetMovement2", "tblNetMovement3", "tblNetMovement4"
                 frm.laneGroupBox.Enabled = True
                 frm.linkGroupBox.Enabled = True
                 frm.laneGroupBox.Text = "Movement"
@@ -1833,6 +1833,7 @@ Module Misc
         Do While Not EOF(1)
             inpFile = LineInput(1)
             inpFile = Trim(inpFile)
+            If inpFile = "" Then Continue Do
             resFileName = Microsoft.VisualBasic.Left(inpFile, Len(inpFile) - 4)
             resFileName = resFileName & ".out"
             FileOpen(100, resFileName, OpenMode.Input)

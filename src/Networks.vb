@@ -64,6 +64,7 @@ Module Networks
 
             'remove any leading blanks
             strInput = Trim(strInput)
+            If strInput = "" Then Continue Do
 
             'remove the reportfile extension of "lst" and put the "out" extension
             strInput = Left(strInput, Len(strInput) - 4) + ".out"

@@ -18,15 +18,14 @@ Module dbUtil
     Private connStr As String
 
     Public Sub openDB()
-        ' An already open connection is switched with ChangeDatabase instead of being opened
-        ' again.
+        ' An already open connection is closed first, since the Jet provider cannot switch
+        ' files with ChangeDatabase; the connection is then opened on the current file.
         If dbConn IsNot Nothing AndAlso dbConn.State.ToString = "Open" Then
-            dbConn.ChangeDatabase((dbPath & dbName))
-        Else
-            connStr = "Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & dbPath & dbName & ";Jet OLEDB:Database Password=DB_PASSWORD"
-            dbConn = New OleDbConnection(connStr)
-            dbConn.Open()
+            dbConn.Close()
         End If
+        connStr = "Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & dbPath & dbName & ";Jet OLEDB:Database Password=DB_PASSWORD"
+        dbConn = New OleDbConnection(connStr)
+        dbConn.Open()
 
     End Sub
 

@@ -54,6 +54,7 @@ Module freLanes
 
             s1 = LineInput(1)
             s1 = Trim(s1)
+            If s1 = "" Then Continue Do
             ' The last four characters of the listed name are replaced by ".out", so "run1.trf" is
             ' opened as "run1.out". Each line must therefore be at least four characters long.
             s1 = Left(s1, Len(s1) - 4)

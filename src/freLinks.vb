@@ -40,6 +40,7 @@ Module freLinks
 			strline = LineInput(1)
 			'Gets the next .Inp file name and changes the extension to .Out
 			strline = Trim(strline)
+			If strline = "" Then Continue Do
 			' "run1.inp" becomes "run1.out"; a name shorter than four characters makes Left throw.
 			strline = Left(strline, Len(strline) - 4)
 			strline = strline & ".out"

@@ -41,6 +41,7 @@ Module fresimNetworks
 			strline = LineInput(1)
 			'Gets the next .Inp file name and changes the extension to .Out
 			strline = Trim(strline)
+			If strline = "" Then Continue Do
 			' Drops the last four characters, so "run1.inp" becomes "run1.out"; each listed name
 			' needs at least four characters or Left throws.
 			strline = Left(strline, Len(strline) - 4)

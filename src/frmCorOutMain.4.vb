@@ -479,6 +479,10 @@ Partial Public Class frmCorOutMain
             While dpBox.SelectedIndices.Count <> 0
                 dpBox.Items.RemoveAt(dpBox.SelectedIndices(0))
             End While
+            If dpBox.Items.Count = 0 Then
+                laneBox.Items.Clear()
+                mnuTemplateSave.Enabled = False
+            End If
         End If
     End Sub
 

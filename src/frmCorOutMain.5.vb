@@ -1505,9 +1505,9 @@ Partial Public Class frmCorOutMain
                     For iPer = 0 To intervalBox.Items.Count - 1
                         ' The filter picks rows whose [Data Point] equals the item text and
                         ' whose interval equals the IntervalDes text, both compared as quoted
-                        ' strings. Example: data point A and description B give [Data
+                        ' strings with any apostrophe doubled. Example: data point A and description B give [Data
                         ' Point]='A' and interval='B'.
-                        sDPInfo = "[Data Point]='" & dpBox.Items(iDP).Text & "' and interval='" & CType(intervalBox.Items(iPer), MiscClasses.IntervalInfo).IntervalDes & "'"
+                        sDPInfo = "[Data Point]='" & Replace(dpBox.Items(iDP).Text, "'", "''") & "' and interval='" & Replace(CType(intervalBox.Items(iPer), MiscClasses.IntervalInfo).IntervalDes, "'", "''") & "'"
 
                         Dim rowDetails() As DataRow = tblNetOneDSAll.Tables(0).Select(sDPInfo)
                         ' Each matching row writes from the start of the interval's block, so

@@ -695,9 +695,8 @@ Partial Public Class frmCorOutMain
 
                 For icol = dataSheet.FixedCols To dataSheet.Cols - 1
                     dataSheet.Col = icol
-                    ' Chr(34) is the double quote; quotes inside the cell text are written as they
-                    ' are.
-                    s = Chr(34) & dataSheet.Text & Chr(34) & ","
+                    ' Chr(34) is the double quote; quotes inside the cell text are doubled.
+                    s = Chr(34) & Replace(dataSheet.Text, Chr(34), Chr(34) & Chr(34)) & Chr(34) & ","
                     fo.Write(s)
                 Next
                 fo.WriteLine()

@@ -9,7 +9,7 @@ Public Class frmList
             Else
                 Try
                     'For the start-up form, the first instance created is the default instance.
-                    If System.Reflection.Assembly.GetExecutingAssembly.EntryPoint.GetType Is Me.GetType Then
+                    If System.Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType Is Me.GetType Then
                         mDefinstance = Me
                     End If
                 Catch

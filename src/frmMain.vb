@@ -56,8 +56,8 @@ Public Class frmMain
     End Sub
 
   ''' <summary>
-  ''' Fills the recent-project slots from RecentPrj.log, which is opened by a relative name and so
-  ''' looked up in the current working directory. The file holds pairs of lines: a full project
+  ''' Fills the recent-project slots from RecentPrj.log beside the executable, the file that
+  ''' updateRecentPrj writes. The file holds pairs of lines: a full project
   ''' path, then a text for the matching lblPrjMod label. For a first line "C:\Proj\run1.mdb", the
   ''' link reads "run1" and the full path becomes the link's tooltip, where the click handlers read
   ''' it back. Slots with no entry keep their designer text, "Project n", and an empty tooltip.
@@ -79,7 +79,7 @@ Public Class frmMain
 
     ' File number 1 is the handle shared by FileOpen, EOF, LineInput and FileClose, and it stays
     ' in use until FileClose.
-    FileOpen(1, "RecentPrj.log", OpenMode.Input)
+    FileOpen(1, IO.Path.GetDirectoryName(Application.ExecutablePath) & "\RecentPrj.log", OpenMode.Input)
     While Not EOF(1)
       tmpstr = LineInput(1)
       arrPrjLinkLabel(i).Text = IO.Path.GetFileNameWithoutExtension _

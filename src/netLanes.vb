@@ -48,6 +48,7 @@ Module netLanes
         While EOF(1) = False
             line = LineInput(1)
             line = Trim(line)
+            If line = "" Then Continue While
             line = Left(line, Len(line) - 4)
             line = line & ".out"
             FileOpen(100, line, OpenMode.Input)
@@ -119,6 +120,7 @@ Module netLanes
         While EOF(1) = False
             line = LineInput(1)
             line = Trim(line)
+            If line = "" Then Continue While
             line = Left(line, Len(line) - 4)
             line = line & ".out"
             FileOpen(100, line, OpenMode.Input)

@@ -53,6 +53,7 @@ Module netLinks
         While EOF(1) = False
             line = LineInput(1)
             line = Trim(line)
+            If line = "" Then Continue While
             ' Drops the last four characters and appends ".out", so "run1.dat" becomes "run1.out".
             ' A listed name shorter than four characters makes Left raise an error.
             line = Left(line, Len(line) - 4)
@@ -120,8 +121,8 @@ Module netLinks
                                         ' MoveTimeMinPMile 3.
                                         If .Fields("VehMiles").Value <> 0 Then
                                             .Fields("MoveTimeMinPMile").Value = .Fields("MovetimeVehMin").Value / .Fields("VehMiles").Value
-                                            .Fields("ControlDelayMinPMile").Value = .Fields("ControlDelaySecPVeh").Value / (60 * .Fields("VehMiles").Value)
-                                            .Fields("QueueDelayMinPMile").Value = .Fields("QueueDelaySecPVeh").Value / (60 * .Fields("VehMiles").Value)
+                                            .Fields("ControlDelayMinPMile").Value = .Fields("ControlDelaySecPVeh").Value * .Fields("VehTrips").Value / (60 * .Fields("VehMiles").Value)
+                                            .Fields("QueueDelayMinPMile").Value = .Fields("QueueDelaySecPVeh").Value * .Fields("VehTrips").Value / (60 * .Fields("VehMiles").Value)
                                         Else
                                             .Fields("MoveTimeMinPMile").Value = 0
                                             .Fields("ControlDelayMinPMile").Value = 0
@@ -220,6 +221,7 @@ Module netLinks
         While EOF(1) = False
             line = LineInput(1)
             line = Trim(line)
+            If line = "" Then Continue While
             line = Left(line, Len(line) - 4)
             line = line & ".out"
             FileOpen(100, line, OpenMode.Input)
@@ -273,8 +275,8 @@ Module netLinks
 
                                         If .Fields("VehMiles").Value <> 0 Then
                                             .Fields("MoveTimeMinPMile").Value = .Fields("MovetimeVehMin").Value / .Fields("VehMiles").Value
-                                            .Fields("ControlDelayMinPMile").Value = .Fields("ControlDelaySecPVeh").Value / (60 * .Fields("VehMiles").Value)
-                                            .Fields("QueueDelayMinPMile").Value = .Fields("QueueDelaySecPVeh").Value / (60 * .Fields("VehMiles").Value)
+                                            .Fields("ControlDelayMinPMile").Value = .Fields("ControlDelaySecPVeh").Value * .Fields("VehTrips").Value / (60 * .Fields("VehMiles").Value)
+                                            .Fields("QueueDelayMinPMile").Value = .Fields("QueueDelaySecPVeh").Value * .Fields("VehTrips").Value / (60 * .Fields("VehMiles").Value)
                                         Else
                                             .Fields("MoveTimeMinPMile").Value = 0
                                             .Fields("ControlDelayMinPMile").Value = 0

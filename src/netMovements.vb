@@ -148,6 +148,7 @@ Module netMovements
 		Do While Not EOF(1)
 			inptLine = LineInput(1)
 			inptLine = Trim(inptLine)
+			If inptLine = "" Then Continue Do
 			' The last four characters of the trimmed name are replaced with ".out", so a listed
 			' "run1.dat" opens "run1.out". A name shorter than four characters makes Left fail.
 			inptLine = Left(inptLine, Len(inptLine) - 4)
@@ -253,19 +254,19 @@ Module netMovements
 															.Fields("DelayTimeVehMin").Value = CSng(Trim(Mid(inputLine, dlStartC(rI), dlRecL(rI))))
 															.Fields("TotalTimeVehMin").Value = CSng(Trim(Mid(inputLine, ttStartC(rI), ttRecL(rI))))
 															
-															If dStN(llPos) <> .Fields("fromNode").Value And tStn(llPos) <> .Fields("toNode").Value Then
+															If dStN(llPos) <> .Fields("fromNode").Value Or tStn(llPos) <> .Fields("toNode").Value Then
 																vStN.FindFirst("FromNode=" & Trim(Mid(inputLine, 7, 4)) & _
 																				 " And ToNode=" & Trim(Mid(inputLine, 12, 4)) & " and " & _
 																				 " RunId = " & Str(runNo) & _
 																				 " and IntervalId=" & Str(intNum) & _
 																				 " and movement='" & mType(rI) & "'")
-																If vStN.Fields("VehTrips").Value <> 0 Then
+																If Not vStN.NoMatch AndAlso vStN.Fields("VehTrips").Value <> 0 Then
 																	' Vehicle-minutes are converted to seconds per
 																	' vehicle and to minutes per mile. For example, 30
 																	' vehicle-minutes with 120 trips gives 30 × 60 / 120
 																	' = 15 seconds, and 30 vehicle-minutes with 10
 																	' vehicle miles gives 3 minutes per mile. A zero
-																	' divisor stores 0 instead.
+																	' divisor, or no Table I record, stores 0 instead.
 																	.Fields("MoveTimeSecPVeh").Value = (.Fields("MoveTimeVehMin").Value * 60) / vStN.Fields("VehTrips").Value
 																	.Fields("DelayTimeSecPVeh").Value = (.Fields("DelayTimeVehMin").Value * 60) / vStN.Fields("VehTrips").Value
 																	.Fields("TotalTimeSecPVeh").Value = (.Fields("TotalTimeVehMin").Value * 60) / vStN.Fields("VehTrips").Value
@@ -274,7 +275,7 @@ Module netMovements
 																	.Fields("DelayTimeSecPVeh").Value = 0
 																	.Fields("TotalTimeSecPVeh").Value = 0
 																End If
-																If vStN.Fields("VehMile").Value <> 0 Then
+																If Not vStN.NoMatch AndAlso vStN.Fields("VehMile").Value <> 0 Then
 																	.Fields("MoveTimeMinPMile").Value = .Fields("MoveTimeVehMin").Value / vStN.Fields("VehMile").Value
 																	.Fields("DelayTimeMinPMile").Value = .Fields("DelayTimeVehMin").Value / vStN.Fields("VehMile").Value
 																	.Fields("TotalTimeMinPMile").Value = .Fields("TotalTimeVehMin").Value / vStN.Fields("VehMile").Value
@@ -312,7 +313,10 @@ Module netMovements
 														Next rI
 													End With
 												End If
-											ElseIf InStr(inputLine, "NETSIM MOVEMENT SPECIFIC STATISTICS - TABLE III") <> 0 Or InStr(inputLine, "NETSIM SECTION SPECIFIC STATISTICS") <> 0 Or InStr(inputLine, "NETWORK-WIDE AVERAGE STATISTICS") <> 0 Then 
+											ElseIf InStr(inputLine, "NETSIM SECTION SPECIFIC STATISTICS") <> 0 Or InStr(inputLine, "NETWORK-WIDE AVERAGE STATISTICS") <> 0 Then
+												' A section or network header with no Table III before it ends this interval.
+												Exit Do
+											ElseIf InStr(inputLine, "NETSIM MOVEMENT SPECIFIC STATISTICS - TABLE III") <> 0 Then 
 												frmCorOutMain.DefInstance.Refresh()
 												llPos = 0
 												Do While Not EOF(100)
@@ -329,13 +333,13 @@ Module netMovements
 																	.Fields("movement").Value = mType(rI)
 																	.Fields("QueueTimeVehMin").Value = CSng(Trim(Mid(inputLine, qtStartC(rI), qtRecL(rI))))
 																	.Fields("StopTimeVehMin").Value = CSng(Trim(Mid(inputLine, stStartC(rI), stRecL(rI))))
-																	If dStN(llPos) <> .Fields("fromNode").Value And tStn(llPos) <> .Fields("toNode").Value Then
+																	If dStN(llPos) <> .Fields("fromNode").Value Or tStn(llPos) <> .Fields("toNode").Value Then
 																		vStN.FindFirst("FromNode=" & Trim(Mid(inputLine, 7, 4)) & _
 																					  " And ToNode=" & Trim(Mid(inputLine, 12, 4)) & " and " & _
 																					  " RunId = " & Str(runNo) & _
 																					  " and IntervalId=" & Str(intNum) & _
 																					  " and movement='" & mType(rI) & "'")
-																		If vStN.Fields("VehTrips").Value <> 0 Then
+																		If Not vStN.NoMatch AndAlso vStN.Fields("VehTrips").Value <> 0 Then
 																			' These use the same per-vehicle and per-mile
 																			' conversions as Table II, applied to queue and stop
 																			' times.
@@ -345,7 +349,7 @@ Module netMovements
 																			.Fields("QueueTimeSecPVeh").Value = 0
 																			.Fields("StopTimeSecPVeh").Value = 0
 																		End If
-																		If vStN.Fields("VehMile").Value <> 0 Then
+																		If Not vStN.NoMatch AndAlso vStN.Fields("VehMile").Value <> 0 Then
 																			.Fields("QueueTimeMinPMile").Value = .Fields("QueueTimeVehMin").Value / vStN.Fields("VehMile").Value
 																			.Fields("StopTimeMinPMile").Value = .Fields("StopTimeVehMin").Value / vStN.Fields("VehMile").Value
 																		Else
@@ -390,18 +394,18 @@ Module netMovements
 																			.Fields("IntervalId").Value = intNum
 																			.Fields("movement").Value = mType(rI)
 																			.Fields("ControlDelayVehMin").Value = CSng(Trim(Mid(inputLine, cdStartC(rI), cdRecL(rI))))
-																			If dStN(llPos) <> .Fields("fromNode").Value And tStn(llPos) <> .Fields("toNode").Value Then
+																			If dStN(llPos) <> .Fields("fromNode").Value Or tStn(llPos) <> .Fields("toNode").Value Then
 																				vStN.FindFirst("FromNode=" & Trim(Mid(inputLine, 7, 4)) & _
 																							  " And ToNode=" & Trim(Mid(inputLine, 12, 4)) & " and " & _
 																							  " RunId = " & Str(runNo) & _
 																							  " and IntervalId=" & Str(intNum) & _
 																							  " and movement='" & mType(rI) & "'")
-																				If vStN.Fields("VehTrips").Value <> 0 Then
+																				If Not vStN.NoMatch AndAlso vStN.Fields("VehTrips").Value <> 0 Then
 																					.Fields("ControlDelaySecPVeh").Value = (.Fields("ControlDelayVehMin").Value * 60) / vStN.Fields("VehTrips").Value
 																				Else
 																					.Fields("ControlDelaySecPVeh").Value = 0
 																				End If
-																				If vStN.Fields("VehMile").Value <> 0 Then
+																				If Not vStN.NoMatch AndAlso vStN.Fields("VehMile").Value <> 0 Then
 																					.Fields("ControlDelayMinPMile").Value = .Fields("ControlDelayVehMin").Value / vStN.Fields("VehMile").Value
 																				Else
 																					.Fields("ControlDelayMinPMile").Value = 0

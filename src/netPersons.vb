@@ -50,6 +50,7 @@ Module netPersons
 			
 			'get the file name
 			inFLine = Trim(inFLine)
+			If inFLine = "" Then Continue Do
 			inFLine = Left(inFLine, Len(inFLine) - 4)
 			inFLine = inFLine & ".out"
 			

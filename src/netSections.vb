@@ -52,6 +52,7 @@ Module netSections
 			
 			'get the file name
 			inFLine = Trim(inFLine)
+			If inFLine = "" Then Continue Do
 			' Replaces the last four characters with .out, so a listed name such as case1.inp
 			' opens case1.out.
 			inFLine = Left(inFLine, Len(inFLine) - 4)

@@ -55,6 +55,7 @@ Module netsimNetworks
         Do Until EOF(1)
             varString = LineInput(1)
             varString = Trim(varString)
+            If varString = "" Then Continue Do
 
             'change filename
             varString = Left(varString, Len(varString) - 4)
@@ -296,6 +297,7 @@ Module netsimNetworks
         Do Until EOF(1)
             varString = LineInput(1)
             varString = Trim(varString)
+            If varString = "" Then Continue Do
             'change filename
             varString = Left(varString, Len(varString) - 4)
             varString = varString & ".out"

@@ -201,10 +201,14 @@ Namespace Global.DAO
         End Sub
 
         ' Finds the first row of the table that meets the criteria, rows added here included.
+        ' With none, NoMatch is True and the current row stays.
         Public Sub FindFirst(ByVal criteria As String)
             Dim found As List(Of Object()) = Query("SELECT rowid AS rowid_, * FROM [" & mTable & "] WHERE " & criteria & " ORDER BY rowid LIMIT 1")
+            NoMatch = found.Count = 0
             If found.Count > 0 Then mCurrent = found(0)
         End Sub
+
+        Public Property NoMatch As Boolean
 
         Public Sub AddNew()
             mPending = New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)

@@ -28,12 +28,6 @@ Namespace Global.System.Data.OleDb
             Sqlite = JetSql.Connect(mPath)
         End Sub
 
-        Public Sub ChangeDatabase(ByVal path As String)
-            Close()
-            mPath = path
-            Open()
-        End Sub
-
         Public Sub Close()
             If Sqlite IsNot Nothing Then Sqlite.Close()
             Sqlite = Nothing

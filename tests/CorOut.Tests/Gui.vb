@@ -134,7 +134,7 @@ Public Module Gui
         c.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Type() {e.GetType()}, Nothing).Invoke(c, New Object() {e})
     End Sub
 
-    ''' <summary>A list file naming the sample runs, as the program reads it, in a new folder.</summary>
+    ''' <summary>A list file naming the sample runs, as the program reads it, in a new folder; it ends in a blank line, as an editor may leave it.</summary>
     Public Function SampleList() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "corout-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
@@ -143,6 +143,7 @@ Public Module Gui
             File.Copy(Path.Combine(Data, "run" & i & ".out"), Path.Combine(folder, "run" & i & ".out"))
             lines.Add(Path.Combine(folder, "run" & i & ".dat"))
         Next
+        lines.Add("")
         File.WriteAllLines(Path.Combine(folder, "study.inp"), lines)
         Return Path.Combine(folder, "study.inp")
     End Function

@@ -14,8 +14,12 @@ Public Class ProjectTests
 
     ''' <summary>Makes a project from the sample with the given modules through the welcome screen's New.</summary>
     Public Shared Function NewProject(ByVal check As Action(Of frmCorOutMain), ByVal ParamArray modules() As String) As String
+        Return NewProjectFrom(SampleList(), check, modules)
+    End Function
+
+    ''' <summary>Makes a project from the given list file, as NewProject does.</summary>
+    Public Shared Function NewProjectFrom(ByVal list As String, ByVal check As Action(Of frmCorOutMain), ByVal ParamArray modules() As String) As String
         File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RecentPrj.log"), "")
-        Dim list As String = SampleList()
         Dim mdb As String = Path.ChangeExtension(list, ".mdb")
         Start(OnForm(Of frmMain)(Sub(f) Raise(f.llblNew, "OnClick", EventArgs.Empty)),
               Pick(list), Pick(mdb), Gui.Modules(modules), Press("OK"),
@@ -54,6 +58,46 @@ Public Class ProjectTests
             Assert.True(CLng(Scalar(mdb, "select count(*) from " & table)) > 0, table)
         Next
         Assert.Equal(13L, Scalar(mdb, "select count(*) from tblSelected where selected"))
+        ' The first link record's lane type, lane count and lot spaces, in the table's column order.
+        Assert.Equal("2 1 0", Scalar(mdb, "select LaneType || ' ' || LaneNo || ' ' || LotsSpace from tblnetsimlaneinfo where FromNode=101 and ToNode=102"))
+        ' Delay per mile is seconds per vehicle times trips over 60 × miles: 24.7 s × 185 / 60 / 46.25 mi = 1.647 min/mi for link (101, 102) in period 1.
+        Assert.Equal(0L, Scalar(mdb, "select count(*) from (select VehMiles, VehTrips, ControlDelaySecPVeh, ControlDelayMinPMile, QueueDelaySecPVeh, QueueDelayMinPMile from tblNetLink union all select VehMiles, VehTrips, ControlDelaySecPVeh, ControlDelayMinPMile, QueueDelaySecPVeh, QueueDelayMinPMile from tblNetSpecificLink) " &
+                                     " where VehTrips = 0 or abs(ControlDelayMinPMile * 60 * VehMiles - ControlDelaySecPVeh * VehTrips) > 0.1 or abs(QueueDelayMinPMile * 60 * VehMiles - QueueDelaySecPVeh * VehTrips) > 0.1"))
+    End Sub
+
+    <Fact>
+    Public Sub MovementTablesDivideByTheTripsOfTheirOwnLink()
+        Dim list As String = SampleList()
+        Dim run1 As String = Path.Combine(Path.GetDirectoryName(list), "run1.out")
+        Dim lines As New List(Of String)(File.ReadAllLines(run1))
+        ' Period 1: Tables II to IV list (102, 101) before (102, 103), the other way round from Table I.
+        For Each row As Integer In {92, 103, 114}
+            Dim first As String = lines(row - 1)
+            lines(row - 1) = lines(row + 1)
+            lines(row + 1) = first
+        Next
+        ' Period 2 has no Tables III and IV: its section table follows Table II.
+        lines.RemoveRange(252, 22)
+        File.WriteAllLines(run1, lines)
+        Dim mdb As String = NewProjectFrom(list, Sub(f)
+                                                 End Sub, "NetMovement")
+        Assert.Equal(0L, Scalar(mdb, "select count(*) from tblNetMovement1 m join (" &
+                                     "select FromNode, ToNode, RunId, IntervalId, Movement, MoveTimeVehMin as VehMin, MoveTimeSecPVeh as SecPVeh from tblNetMovement2 union all " &
+                                     "select FromNode, ToNode, RunId, IntervalId, Movement, QueueTimeVehMin, QueueTimeSecPVeh from tblNetMovement3 union all " &
+                                     "select FromNode, ToNode, RunId, IntervalId, Movement, ControlDelayVehMin, ControlDelaySecPVeh from tblNetMovement4) t " &
+                                     "using (FromNode, ToNode, RunId, IntervalId, Movement) where abs(t.SecPVeh * m.VehTrips - t.VehMin * 60) > 0.1"))
+        Assert.Equal(36L, Scalar(mdb, "select count(*) from tblNetMovement2 where RunId=1"))
+        Assert.Equal("1:12 3:12", Scalar(mdb, "select group_concat(IntervalId || ':' || n, ' ') from (select IntervalId, count(*) n from tblNetMovement4 where RunId=1 group by IntervalId order by IntervalId)"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsWithoutAPeriodCardMakeAProjectWithoutIntervals()
+        Dim list As String = SampleList()
+        Dim run1 As String = Path.Combine(Path.GetDirectoryName(list), "run1.out")
+        File.WriteAllLines(run1, Array.FindAll(File.ReadAllLines(run1), Function(line) Mid(line, 87, 2) <> " 3"))
+        File.WriteAllLines(list, {Path.ChangeExtension(run1, ".dat")})
+        Dim mdb As String = NewProjectFrom(list, Sub(f) Assert.Equal(4, f.netSimLinksSelected.Items.Count), "NetLink")
+        Assert.Equal(0L, Scalar(mdb, "select count(*) from tblIntervalInfo"))
     End Sub
     <Fact>
     Public Sub TreeShowsTheLoadedModulesOnlyAndTheDetailsOfAPoint()

@@ -5,6 +5,10 @@ Public Class StartTests
         Dim mdb As String = ProjectTests.NewProject(Sub(f)
                                                     End Sub, "NetLink")
         File.WriteAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RecentPrj.log"), {"/nowhere/gone.mdb", "01/01/2026", mdb, "02/01/2026", "/nowhere/p3.mdb", "", "/nowhere/p4.mdb", "", "/nowhere/p5.mdb", ""})
+        ' Started from another folder, the welcome screen reads the recent projects beside the program.
+        Dim here As String = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(Path.GetTempPath())
+        Try
         Start(OnForm(Of frmMain)(Sub(w)
                                      ' What a mouse meets at the centre of each link is that link, showing its name.
                                      For Each link As LinkLabel In {w.llblOpen, w.llblNew, w.llblExit}
@@ -33,6 +37,9 @@ Public Class StartTests
                                            Assert.Equal(Path.GetDirectoryName(mdb) & "\" & Path.GetFileName(mdb), f.mnuPrj1.Text)
                                            f.Close()
                                        End Sub))
+        Finally
+            Directory.SetCurrentDirectory(here)
+        End Try
     End Sub
 
     <Fact>
