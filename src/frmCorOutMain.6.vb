@@ -741,10 +741,10 @@ Partial Public Class frmCorOutMain
     End Sub
 
     ''' <summary>
-    ''' The help file is given by name only, with no directory.
+    ''' The help file is the one beside the executable.
     ''' </summary>
     Private Sub mnuHelpContent_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHelpContent.Click
-        Help.ShowHelp(Me, "COROUTHelp.chm")
+        Help.ShowHelp(Me, IO.Path.Combine(Application.StartupPath, "COROUTHelp.chm"))
     End Sub
 
 End Class

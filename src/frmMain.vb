@@ -302,11 +302,10 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Opens COROUTHelp.chm by relative name, so it is resolved against the current working
-    ''' directory, with this form as the help owner.
+    ''' Opens COROUTHelp.chm beside the executable, with this form as the help owner.
     ''' </summary>
     Private Sub lblHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblHelp.Click
-        Help.ShowHelp(Me, "COROUTHelp.chm")
+        Help.ShowHelp(Me, IO.Path.Combine(Application.StartupPath, "COROUTHelp.chm"))
     End Sub
 
 End Class

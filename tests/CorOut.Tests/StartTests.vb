@@ -71,19 +71,21 @@ Public Class StartTests
 
     <Fact>
     Public Sub HelpOnTheWelcomeScreenAndInTheMenuOpensTheHelpFile()
+        ' The help file beside the program, whatever the working folder.
+        Dim help As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "COROUTHelp.chm")
         Dim record As String = Path.GetTempFileName()
         Dim viewer As String = Path.GetTempFileName()
         File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$@"" > " & record & vbLf)
         Diagnostics.Process.Start("chmod", "+x " & viewer).WaitForExit()
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
         ProjectTests.NewProject(Sub(f) f.mnuHelpContent.PerformClick(), "NetLink")
-        Assert.Equal("COROUTHelp.chm", Viewed(record))
+        Assert.Equal(help, Viewed(record))
         Start(OnForm(Of frmMain)(Sub(w)
                                      Raise(w.lblHelp, "OnClick", EventArgs.Empty)
                                      Raise(w.llblPrj1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(w.llblPrj1.Links(0)))
                                  End Sub),
               OnForm(Of frmCorOutMain)(Sub(f) f.Close()))
-        Assert.Equal("COROUTHelp.chm", Viewed(record))
-        Assert.True(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "COROUTHelp.chm")))
+        Assert.Equal(help, Viewed(record))
+        Assert.True(File.Exists(help))
     End Sub
 End Class
