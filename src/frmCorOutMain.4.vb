@@ -475,14 +475,8 @@ Partial Public Class frmCorOutMain
 
     Private Sub dpBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dpBox.KeyDown
         If e.KeyCode = Windows.Forms.Keys.Delete Then
-            'if there are any elements selected then delete them....
-            While dpBox.SelectedIndices.Count <> 0
-                dpBox.Items.RemoveAt(dpBox.SelectedIndices(0))
-            End While
-            If dpBox.Items.Count = 0 Then
-                laneBox.Items.Clear()
-                mnuTemplateSave.Enabled = False
-            End If
+            'if there are any elements selected then delete them, as the menu's Remove does....
+            MenuItem5_Click(sender, e)
         End If
     End Sub
 
