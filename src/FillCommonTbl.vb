@@ -57,16 +57,16 @@ Module FillCommonTbl
                         sqlstr = "insert into tblNodeInfo(NodeId,Northing, Easting) values(" & Str(ND) & "," & Str(NORTH) & "," & Str(EAST) & ")"
                         dbs.Execute(sqlstr)
                     ElseIf InStr(rec, "TRAF SIMULATION MODEL") Then
-                        GoTo ExitLoop4
+                        GoTo NodesRead
                     End If
                 End While
                 ' The file has ended or a header was reached, so the outer loop must not resume.
-                GoTo ExitLoop4
+                GoTo NodesRead
             ElseIf InStr(rec, "TIME PERIOD") Then
-                GoTo ExitLoop4
+                GoTo NodesRead
             End If
         End While
-ExitLoop4:
+NodesRead:
         FileClose(100)
     End Sub
 
@@ -192,15 +192,15 @@ ExitLoop4:
                         dbs.Execute(sqlstr)
 
                     ElseIf InStr(rec, "TRAF SIMULATION MODEL") Then
-                        GoTo ExitLoop1
+                        GoTo LinksRead
                     End If
                 End While
-                GoTo ExitLoop1
+                GoTo LinksRead
             ElseIf InStr(rec, "TIME PERIOD") Then
-                GoTo ExitLoop1
+                GoTo LinksRead
             End If
         End While
-ExitLoop1:
+LinksRead:
         FileClose(100)
 
         ' A second pass over the file is needed because names come from type 10 records and are
@@ -228,15 +228,15 @@ ExitLoop1:
                         sqlstr = "update tblLinkInfo set Name='" & Replace(Name, "'", "''") & "' where FromNode =" & FromNode & " and ToNode=" & ToNode & " and type=2"
                         dbs.Execute(sqlstr)
                     ElseIf InStr(rec, "TRAF SIMULATION MODEL") Then
-                        GoTo ExitLoop5
+                        GoTo NamesRead
                     End If
                 End While
-                GoTo ExitLoop5
+                GoTo NamesRead
             ElseIf InStr(rec, "TIME PERIOD") Then
-                GoTo ExitLoop5
+                GoTo NamesRead
             End If
         End While
-ExitLoop5:
+NamesRead:
         FileClose(100)
     End Sub
 
@@ -265,14 +265,14 @@ ExitLoop5:
                     ' RunPath stores the list line as written rather than the derived .out path.
                     sqlstr = "insert into tblRunInfo (RunPath, SeedH, SeedT, SeedG) values('" & Replace(buf, "'", "''") & "'," & SeedH & "," & SeedT & "," & SeedG & ")"
                     dbs.Execute(sqlstr)
-                    GoTo ExitLoop7
+                    GoTo SeedRead
                 ElseIf InStr(outLine, "TIME PERIOD") Then
-                    GoTo ExitLoop7
+                    GoTo SeedRead
                 End If
             End While
 ' Reached after the insert, at TIME PERIOD or at end of file, so a file without a seed record adds
 ' no row but is still closed.
-ExitLoop7:
+SeedRead:
             FileClose(100)
         End While
         FileClose(1)
@@ -323,12 +323,12 @@ ExitLoop7:
                 Else
                     tm_topcountpoint = 0
                 End If
-                GoTo ExitLoop3
+                GoTo PeriodsRead
             ElseIf InStr(buf, "TIME PERIOD") Then
-                GoTo ExitLoop3
+                GoTo PeriodsRead
             End If
         End While
-ExitLoop3:
+PeriodsRead:
         ' count ended one past the last stored entry, so it now equals the number of lengths
         ' read, or 0 when the file has no type 3 card.
         count = count - 1

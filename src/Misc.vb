@@ -6,8 +6,8 @@ Imports System.Xml
 
 Module Misc
     Public runModule(10) As Boolean
-    Public acutalSimStartTimeHour As Integer
-    Public acutalSimStartTimeMin As Integer
+    Public actualSimStartTimeHour As Integer
+    Public actualSimStartTimeMin As Integer
     Private tValue90() As Single = {3.078, 1.886, 1.638, 1.533, 1.476, _
                                     1.440, 1.415, 1.397, 1.383, 1.372, _
                                     1.363, 1.356, 1.350, 1.345, 1.341, _
@@ -38,7 +38,7 @@ Module Misc
         Dim dtStart As Date = Now
         Dim durStart As TimeSpan = New TimeSpan(dtStart.Ticks)
         ''fill tblnetlink
-        getAcutalSimStartTime(acutalSimStartTimeHour, acutalSimStartTimeMin)
+        getActualSimStartTime(actualSimStartTimeHour, actualSimStartTimeMin)
         If runModule(2) = result Then
             netLink()
             netSpecificLink()
@@ -213,7 +213,7 @@ Module Misc
         Dim i As Integer
         Dim sString, rString As String
         Dim tString As String = "("
-        Dim querry As String
+        Dim query As String
         Dim dRow As DataRow
 
         rString = "("
@@ -249,12 +249,12 @@ Module Misc
                     frmCorOutMain.DefInstance.statsGrid.DataSource = Nothing
                     Exit Sub
                 End If
-                querry = "TRANSFORM " & sString & _
+                query = "TRANSFORM " & sString & _
                             " SELECT FromNode as [From Node], ToNode as [To Node] FROM(" & tName & ")" & _
                             "where (fromnode in " & rString & ") and (tonode in " & tString & ") and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode PIVOT IntervalId"
 
-                adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.Fill(dataTbl)
                 colNames(dataTbl, 2)
             Case "tblNetLink"
@@ -274,13 +274,13 @@ Module Misc
                     frmCorOutMain.DefInstance.statsGrid.DataSource = Nothing
                     Exit Sub
                 End If
-                querry = "TRANSFORM " & sString & _
+                query = "TRANSFORM " & sString & _
                             " SELECT FromNode as [From Node], ToNode as [To Node] FROM(" & tName & ")" & _
                             "where (fromnode in " & rString & ") and (tonode in " & tString & ") and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode PIVOT IntervalId"
 
                 Dim ds As New DataSet
-                adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.FillSchema(ds, SchemaType.Source)
                 ds.Tables(0).PrimaryKey = New DataColumn() {ds.Tables(0).Columns(0), _
                                                             ds.Tables(0).Columns(1)}
@@ -328,12 +328,12 @@ Module Misc
                     frmCorOutMain.DefInstance.statsGrid.DataSource = Nothing
                     Exit Sub
                 End If
-                querry = "TRANSFORM " & sString & _
+                query = "TRANSFORM " & sString & _
                             " SELECT FromNode as [From Node], ToNode as [To Node], Movement FROM(" & tName & ")" & _
                             "where (fromnode in " & rString & ") and (tonode in " & tString & ") and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode, Movement PIVOT IntervalId"
 
-                adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.Fill(dataTbl)
                 colNames(dataTbl, 3)
 
@@ -354,13 +354,13 @@ Module Misc
                     frmCorOutMain.DefInstance.statsGrid.DataSource = Nothing
                     Exit Sub
                 End If
-                querry = "TRANSFORM " & sString & _
+                query = "TRANSFORM " & sString & _
                             " SELECT FromNode as [From Node], ToNode as [To Node], lane as [Lane], Name as [Name] FROM(" & tName & ")" & _
                             "where (fromnode in " & rString & ") and (tonode in " & tString & ") and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode, Lane,name PIVOT IntervalId"
 
                 Dim ds As New DataSet
-                adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.FillSchema(ds, SchemaType.Source)
                 ds.Tables(0).PrimaryKey = New DataColumn() {ds.Tables(0).Columns(0), _
                                                             ds.Tables(0).Columns(1), _
@@ -409,12 +409,12 @@ Module Misc
                     frmCorOutMain.DefInstance.statsGrid.DataSource = Nothing
                     Exit Sub
                 End If
-                querry = "TRANSFORM " & sString & _
+                query = "TRANSFORM " & sString & _
                             " SELECT FromNode as [From Node], ToNode as [To Node], lane as [Lane] FROM(" & tName & ")" & _
                             "where (fromnode in " & rString & ") and (tonode in " & tString & ") and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode, Lane PIVOT IntervalId"
 
-                adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.Fill(dataTbl)
                 colNames(dataTbl, 3)
 
@@ -424,12 +424,12 @@ Module Misc
                     frmCorOutMain.DefInstance.statsGrid.DataSource = Nothing
                     Exit Sub
                 End If
-                querry = "TRANSFORM " & sString & _
+                query = "TRANSFORM " & sString & _
                          " SELECT  sectionNo as [Section No] FROM(" & tName & ")" & _
                          " where runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                          " GROUP BY sectionNo PIVOT IntervalId"
 
-                adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.Fill(dataTbl)
                 colNames(dataTbl, 1)
 
@@ -439,11 +439,11 @@ Module Misc
                     frmCorOutMain.DefInstance.statsGrid.DataSource = Nothing
                     Exit Sub
                 End If
-                querry = "select " & sString & ", intervalid from " & tName & _
+                query = "select " & sString & ", intervalid from " & tName & _
                          " where runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                          " group by intervalid"
                 Dim curTbl As New DataTable
-                adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.Fill(dataTbl)
                 curTbl = makeGridTable(dataTbl.Rows.Count)
                 i = 0
@@ -464,11 +464,11 @@ Module Misc
                     frmCorOutMain.DefInstance.statsGrid.DataSource = Nothing
                     Exit Sub
                 End If
-                querry = "select " & sString & ", intervalid from " & tName & _
+                query = "select " & sString & ", intervalid from " & tName & _
                          " where runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                          " group by intervalid"
                 Dim curTbl As New DataTable
-                adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.Fill(dataTbl)
                 curTbl = makeGridTable(dataTbl.Rows.Count)
                 i = 0
@@ -481,10 +481,10 @@ Module Misc
                 adapter.FillSchema(netDt, SchemaType.Mapped)
                 newDT = New DataTable
                 If existCol(netDt, dPoint) Then
-                    querry = "select " & sString & ", intervalid from " & "tblNetSpecificNetwork" & _
+                    query = "select " & sString & ", intervalid from " & "tblNetSpecificNetwork" & _
                              " where runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                              " group by intervalid"
-                    adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+                    adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                     adapter.Fill(newDT)
                     fromCol = curTbl.Columns.Count
                     addCol(curTbl, newDT.Rows.Count)
@@ -601,9 +601,9 @@ Module Misc
     Public Sub showDetails(ByVal tName As String, ByVal dPoint As String)
         Dim adapter As OleDbDataAdapter
         Dim detailInfo As New DataTable
-        Dim querry As String
-        querry = "select Name, NativeUnits, defn from tbldatahead where table=? and datapoint=?"
-        adapter = New OleDbDataAdapter(querry, dbUtil.dbConn)
+        Dim query As String
+        query = "select Name, NativeUnits, defn from tbldatahead where table=? and datapoint=?"
+        adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
         adapter.SelectCommand.Parameters.Add(New OleDbParameter("table", tName))
         adapter.SelectCommand.Parameters.Add(New OleDbParameter("datapoint", dPoint))
         adapter.Fill(detailInfo)
@@ -1107,7 +1107,7 @@ Module Misc
         End Select
     End Sub
     Public Function makeQStr(ByVal dpoint As String, ByVal dpName As String, ByVal tblName As String, ByVal intervalType As Boolean) As String
-        Dim querry, linkList, laneList As String
+        Dim query, linkList, laneList As String
         Dim toList, intervalList As String
         Dim i As Integer
         Dim interval As MiscClasses.IntervalInfo
@@ -1133,7 +1133,7 @@ Module Misc
                 Next
                 intervalList = Microsoft.VisualBasic.Left(intervalList, Len(intervalList) - 1)
                 intervalList = intervalList & ")"
-                querry = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode, '" & dpName & "' as [Data Point] from " & tblName & _
+                query = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode, '" & dpName & "' as [Data Point] from " & tblName & _
                             " where fromnode in " & linkList & " and tonode in " & toList & " and intervalid in " & intervalList & " and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode PIVOT IntervalId"
 
@@ -1153,7 +1153,7 @@ Module Misc
                 Next
                 intervalList = Microsoft.VisualBasic.Left(intervalList, Len(intervalList) - 1)
                 intervalList = intervalList & ")"
-                querry = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode, '" & dpName & "' as [Data Point] from " & tblName & _
+                query = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode, '" & dpName & "' as [Data Point] from " & tblName & _
                             " where fromnode in " & linkList & " and tonode in " & toList & " and intervalid in " & intervalList & " and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode PIVOT IntervalId"
 
@@ -1179,7 +1179,7 @@ Module Misc
                 Next
                 laneList = Microsoft.VisualBasic.Left(laneList, Len(laneList) - 1)
                 laneList = laneList & ")"
-                querry = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode,movement, '" & dpName & "' as [Data Point] from " & tblName & _
+                query = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode,movement, '" & dpName & "' as [Data Point] from " & tblName & _
                             " where fromnode in " & linkList & " and tonode in " & toList & " and intervalid in " & intervalList & _
                             " and movement in " & laneList & " and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode,movement PIVOT IntervalId"
@@ -1206,7 +1206,7 @@ Module Misc
                 Next
                 laneList = Microsoft.VisualBasic.Left(laneList, Len(laneList) - 1)
                 laneList = laneList & ")"
-                querry = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode,str(lane)+' ('+name+')', '" & dpName & "' as [Data Point] from " & tblName & _
+                query = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode,str(lane)+' ('+name+')', '" & dpName & "' as [Data Point] from " & tblName & _
                             " where fromnode in " & linkList & " and tonode in " & toList & " and intervalid in " & intervalList & _
                             " and name in " & laneList & " and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode,lane,name PIVOT IntervalId"
@@ -1228,7 +1228,7 @@ Module Misc
                 Next
                 intervalList = Microsoft.VisualBasic.Left(intervalList, Len(intervalList) - 1)
                 intervalList = intervalList & ")"
-                querry = "TRANSFORM " & statStr(dpoint) & " select sectionNo, '" & dpName & "' as [Data Point] from " & tblName & _
+                query = "TRANSFORM " & statStr(dpoint) & " select sectionNo, '" & dpName & "' as [Data Point] from " & tblName & _
                             " where sectionNo in " & laneList & " and intervalid in " & intervalList & " and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY sectionNo PIVOT IntervalId"
 
@@ -1248,7 +1248,7 @@ Module Misc
                 Next
                 intervalList = Microsoft.VisualBasic.Left(intervalList, Len(intervalList) - 1)
                 intervalList = intervalList & ")"
-                querry = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode,str(lane)+','+str(lanecode), '" & dpName & "' as [Data Point] from " & tblName & _
+                query = "TRANSFORM " & statStr(dpoint) & " select fromnode, tonode,str(lane)+','+str(lanecode), '" & dpName & "' as [Data Point] from " & tblName & _
                             " where fromnode in " & linkList & " and tonode in " & toList & " and intervalid in " & intervalList & _
                             " and ( " & laneStr() & ") and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY FromNode, ToNode,lane,lanecode PIVOT IntervalId"
@@ -1261,7 +1261,7 @@ Module Misc
                 Next
                 intervalList = Microsoft.VisualBasic.Left(intervalList, Len(intervalList) - 1)
                 intervalList = intervalList & ")"
-                querry = " select intervalid," & statStr(dpoint) & ", '" & dpName & "' as [Data Point] from " & tblName & _
+                query = " select intervalid," & statStr(dpoint) & ", '" & dpName & "' as [Data Point] from " & tblName & _
                             " where intervalid in " & intervalList & " and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY intervalid "
 
@@ -1274,13 +1274,13 @@ Module Misc
                 Next
                 intervalList = Microsoft.VisualBasic.Left(intervalList, Len(intervalList) - 1)
                 intervalList = intervalList & ")"
-                querry = " select str(intervalid) as [interval]," & statStr(dpoint) & ", '" & dpName & "' as [Data Point] from " & tblName & _
+                query = " select str(intervalid) as [interval]," & statStr(dpoint) & ", '" & dpName & "' as [Data Point] from " & tblName & _
                             " where intervalid in " & intervalList & " and runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                             " GROUP BY intervalid "
 
         End Select
 
-        Return querry
+        Return query
     End Function
     Public Function laneStr() As String
         Dim throughStr, laneConStr, rightConStr As String
@@ -1826,7 +1826,7 @@ Module Misc
         End If
 
     End Sub
-    Public Sub getAcutalSimStartTime(ByRef hour As Integer, ByRef min As Integer)
+    Public Sub getActualSimStartTime(ByRef hour As Integer, ByRef min As Integer)
         Dim inpFile, curLine, resFileName As String
 
         FileOpen(1, inpFName, OpenMode.Input)

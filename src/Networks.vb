@@ -93,7 +93,7 @@ Module Networks
                     lineStyle = "TIME PERIOD " & Trim(Str(rsIntervalInfo.Fields("TimePeriod").Value))
                 End If
 
-                startHour = acutalSimStartTimeHour : startMin = acutalSimStartTimeMin
+                startHour = actualSimStartTimeHour : startMin = actualSimStartTimeMin
                 ' The cumulative-statistics test below uses whatever values startHour and startMin
                 ' hold after this call.
                 getDurationTime(rsIntervalInfo.Fields("Duration").Value, startHour, startMin)

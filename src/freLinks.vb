@@ -50,8 +50,8 @@ Module freLinks
 			FileOpen(100, strline, OpenMode.Input)
 			'Loops through all the intervals
 			For cntInt = 1 To cntRecords
-				SimStartHour = acutalSimStartTimeHour
-				SimStartMin = acutalSimStartTimeMin
+				SimStartHour = actualSimStartTimeHour
+				SimStartMin = actualSimStartTimeMin
 				' The heading search below matches the hour and minute these variables hold after
 				' getDurationTime receives this interval's Duration.
 				getDurationTime(rsIntTime.Fields("Duration").Value, SimStartHour, SimStartMin)

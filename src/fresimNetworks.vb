@@ -55,8 +55,8 @@ Module fresimNetworks
 				' Hour and minute restart from the simulation start for every interval; the
 				' heading search matches whatever they hold after getDurationTime receives this
 				' interval's Duration.
-				SimStartHour = acutalSimStartTimeHour
-				SimStartMin = acutalSimStartTimeMin
+				SimStartHour = actualSimStartTimeHour
+				SimStartMin = actualSimStartTimeMin
 				getDurationTime(rsIntTime.Fields("Duration").Value, SimStartHour, SimStartMin)
 				'Searches in the corresponding .Out file for the interval information and
 				'fills the different fields

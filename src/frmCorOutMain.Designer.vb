@@ -51,8 +51,8 @@ Partial Public Class frmCorOutMain
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents mnuReport2 As System.Windows.Forms.MenuItem
     Friend WithEvents ContextMenu2 As System.Windows.Forms.ContextMenu
-    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDpRemove As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDpRmvAll As System.Windows.Forms.MenuItem
     Friend WithEvents mnuReport1 As System.Windows.Forms.MenuItem
     Friend WithEvents ContextMenu3 As System.Windows.Forms.ContextMenu
     Friend WithEvents mnuDetails As System.Windows.Forms.MenuItem

@@ -129,8 +129,8 @@ Partial Public Class frmCorOutMain
 		Me.prgCaption = New System.Windows.Forms.Label
 		Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
 		Me.ContextMenu2 = New System.Windows.Forms.ContextMenu
-		Me.MenuItem5 = New System.Windows.Forms.MenuItem
-		Me.MenuItem6 = New System.Windows.Forms.MenuItem
+		Me.mnuDpRemove = New System.Windows.Forms.MenuItem
+		Me.mnuDpRmvAll = New System.Windows.Forms.MenuItem
 		Me.Panel2 = New System.Windows.Forms.Panel
 		Me.coroutTree = New System.Windows.Forms.TreeView
 		Me.frameTree = New System.Windows.Forms.GroupBox
@@ -1254,17 +1254,17 @@ Partial Public Class frmCorOutMain
 		'
 		'ContextMenu2
 		'
-		Me.ContextMenu2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem5, Me.MenuItem6})
+		Me.ContextMenu2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuDpRemove, Me.mnuDpRmvAll})
 		'
-		'MenuItem5
+		'mnuDpRemove
 		'
-		Me.MenuItem5.Index = 0
-		Me.MenuItem5.Text = "Remove"
+		Me.mnuDpRemove.Index = 0
+		Me.mnuDpRemove.Text = "Remove"
 		'
-		'MenuItem6
+		'mnuDpRmvAll
 		'
-		Me.MenuItem6.Index = 1
-		Me.MenuItem6.Text = "Remove All"
+		Me.mnuDpRmvAll.Index = 1
+		Me.mnuDpRmvAll.Text = "Remove All"
 		'
 		'Panel2
 		'

@@ -26,7 +26,7 @@ Partial Public Class frmCorOutMain
 
         Dim mAdapter As OleDbDataAdapter
 
-        Dim sFromNode As String
+        Dim sTag As String
 
         Dim iInt As Integer
         Dim iStat As Integer
@@ -53,13 +53,13 @@ Partial Public Class frmCorOutMain
         End If
 
         'Assume that first datapoint and all other datapoints will have same table names!
-        sFromNode = dpBox.Items(0).Tag
+        sTag = dpBox.Items(0).Tag
 
         ' Tags have the form table:part; splTagStr(0) is the table name that selects the
         ' layout and splTagStr(1) is the first argument to Misc.makeQStr, which the
         ' specific-data cases also test as a column name of the specific table. splTagStr is
         ' reused later for split cell values, so these tag parts stay valid only until then.
-        splTagStr = sFromNode.Split(":")
+        splTagStr = sTag.Split(":")
 
         ' tblNetOneDSAll accumulates every data point's rows; tblNetOneDS is a scratch set
         ' filled for each later data point, merged in and then cleared so it can be refilled.
@@ -92,8 +92,8 @@ Partial Public Class frmCorOutMain
                 ' Later data points start at index 1 because index 0 was read just above; each
                 ' one's own tag is split so its table name and part feed its query.
                 For iDP = 1 To dpBox.Items.Count - 1
-                    sFromNode = dpBox.Items(iDP).Tag
-                    splTagStr = sFromNode.Split(":")
+                    sTag = dpBox.Items(iDP).Tag
+                    splTagStr = sTag.Split(":")
 
                     mAdapter.SelectCommand.CommandText = Misc.makeQStr(splTagStr(1), dpBox.Items(iDP).Text, splTagStr(0), False)
                     mAdapter.SelectCommand.Connection = dbUtil.dbConn
@@ -556,8 +556,8 @@ Partial Public Class frmCorOutMain
                 mAdapter.Fill(tblNetOneDSAll)
 
                 For iDP = 1 To dpBox.Items.Count - 1
-                    sFromNode = dpBox.Items(iDP).Tag
-                    splTagStr = sFromNode.Split(":")
+                    sTag = dpBox.Items(iDP).Tag
+                    splTagStr = sTag.Split(":")
                     mAdapter.SelectCommand.CommandText = Misc.makeQStr(splTagStr(1), dpBox.Items(iDP).Text, splTagStr(0), False)
                     mAdapter.SelectCommand.Connection = dbUtil.dbConn
                     mAdapter.Fill(tblNetOneDS)
@@ -1057,8 +1057,8 @@ Partial Public Class frmCorOutMain
                 mAdapter.Fill(tblNetOneDSAll)
                 'Fill other DPs
                 For iDP = 1 To dpBox.Items.Count - 1
-                    sFromNode = dpBox.Items(iDP).Tag
-                    splTagStr = sFromNode.Split(":")
+                    sTag = dpBox.Items(iDP).Tag
+                    splTagStr = sTag.Split(":")
 
                     mAdapter.SelectCommand.CommandText = Misc.makeQStr(splTagStr(1), dpBox.Items(iDP).Text, splTagStr(0), False)
                     mAdapter.SelectCommand.Connection = dbUtil.dbConn

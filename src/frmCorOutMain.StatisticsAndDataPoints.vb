@@ -476,7 +476,7 @@ Partial Public Class frmCorOutMain
     Private Sub dpBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dpBox.KeyDown
         If e.KeyCode = Windows.Forms.Keys.Delete Then
             'if there are any elements selected then delete them, as the menu's Remove does....
-            MenuItem5_Click(sender, e)
+            mnuDpRemove_Click(sender, e)
         End If
     End Sub
 
@@ -518,7 +518,7 @@ Partial Public Class frmCorOutMain
         End If
     End Sub
 
-    Private Sub MenuItem5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
+    Private Sub mnuDpRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDpRemove.Click
         ' Removes the selected datapoints; once the list is empty, the lane box is cleared and
         ' template saving is turned off.
         While dpBox.SelectedIndices.Count <> 0
@@ -531,7 +531,7 @@ Partial Public Class frmCorOutMain
         End If
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+    Private Sub mnuDpRmvAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDpRmvAll.Click
         ' Clears every datapoint and resets the lane box and template saving, as when the last
         ' item is removed.
         dpBox.Items.Clear()

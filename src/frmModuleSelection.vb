@@ -253,7 +253,7 @@ Public Class frmModuleSelection
     End Sub
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Me.DialogResult = DialogResult.Cancel
     End Sub
 

@@ -18,8 +18,8 @@ Module netsimNetworks
         ' 1 and counts run-list lines rather than coming from any table. TP1 is the ordinal
         ' written to IntervalId.
         Dim tp, i, TP1 As Integer
-        Dim rs As dao.Recordset
-        Dim rs1 As dao.Recordset
+        Dim rs As DAO.Recordset
+        Dim rs1 As DAO.Recordset
 
         'find the number of times each qry is to be run (number of intervals)
         rs = dbs.OpenRecordset("Select * from tblIntervalInfo")
@@ -31,7 +31,7 @@ Module netsimNetworks
         rs.MoveFirst()
 
         'open recordset to output data ps
-        rs1 = dbs.OpenRecordset("tblNetsimNetwork", dao.RecordsetTypeEnum.dbOpenDynaset)
+        rs1 = dbs.OpenRecordset("tblNetsimNetwork", DAO.RecordsetTypeEnum.dbOpenDynaset)
 
         ' File number 1 stays open for the whole loop, with one run per line, while file number
         ' 100 is reused for each run's report in turn.
@@ -255,7 +255,7 @@ Module netsimNetworks
         'Copy network records to tblNetSpecificNetwork
         Dim varString, timePdLine, checkPdLine As String
         Dim tp, maxRunNo, j, TP1 As Integer
-        Dim rs, RsNet As dao.Recordset
+        Dim rs, RsNet As DAO.Recordset
 
 
         ' Only distinct periods above 1 are read, so period 1 never gets a row here, and the
@@ -266,7 +266,7 @@ Module netsimNetworks
         ' With no such period, control jumps to the end before the output table or run list is
         ' opened, and nothing is written.
         If rs.EOF Then
-            GoTo insertLabel
+            GoTo NoPeriods
         End If
 
         rs.MoveLast()
@@ -276,7 +276,7 @@ Module netsimNetworks
 
         rs.MoveFirst()
 
-        RsNet = dbs.OpenRecordset("tblNetSpecificNetwork", dao.RecordsetTypeEnum.dbOpenDynaset)
+        RsNet = dbs.OpenRecordset("tblNetSpecificNetwork", DAO.RecordsetTypeEnum.dbOpenDynaset)
 
         FileOpen(1, inpFName, OpenMode.Input)
 
@@ -415,10 +415,10 @@ Module netsimNetworks
 
         rs.Close()
         RsNet.Close()
-        ' Ends the normal path here; insertLabel only marks the end of the sub for the no-period
+        ' Ends the normal path here; NoPeriods only marks the end of the sub for the no-period
         ' case.
         Exit Sub
 
-insertLabel:
+NoPeriods:
     End Sub
 End Module
