@@ -442,7 +442,7 @@ Module Misc
                 query = "select " & sString & ", intervalid from " & tName & _
                          " where runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                          " group by intervalid"
-                Dim curTbl As New DataTable
+                Dim curTbl As DataTable
                 adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.Fill(dataTbl)
                 curTbl = makeGridTable(dataTbl.Rows.Count)
@@ -467,7 +467,7 @@ Module Misc
                 query = "select " & sString & ", intervalid from " & tName & _
                          " where runid<=" & CStr(frmCorOutMain.DefInstance.cmbRun.SelectedItem) & _
                          " group by intervalid"
-                Dim curTbl As New DataTable
+                Dim curTbl As DataTable
                 adapter = New OleDbDataAdapter(query, dbUtil.dbConn)
                 adapter.Fill(dataTbl)
                 curTbl = makeGridTable(dataTbl.Rows.Count)
@@ -545,7 +545,7 @@ Module Misc
     Public Function existCol(ByVal tbl As DataTable, ByVal colName As String) As Boolean
         Dim col As DataColumn
         For Each col In tbl.Columns
-            If colName = CStr(col.ColumnName) Then
+            If colName = col.ColumnName Then
                 Return True
             End If
         Next
@@ -579,7 +579,6 @@ Module Misc
         Dim freSimLinks As New DataTable
         Dim adapter As OleDbDataAdapter
         Dim i As Integer
-        Dim tempStr As String
 
         adapter = New OleDbDataAdapter("select fromnode, tonode from tblLinkinfo where type=2 and fromnode<8000 and tonode<8000", dbUtil.dbConn)
         adapter.Fill(netSimLinks)
@@ -588,12 +587,10 @@ Module Misc
         adapter.Fill(freSimLinks)
 
         For i = 0 To netSimLinks.Rows.Count - 1
-            tempStr = "({0,4:G},{1,4:G})"
-            frmCorOutMain.DefInstance.netSimLinksSelected.Items.Add(CObj(String.Format(tempStr, netSimLinks.Rows(i)("fromnode"), netSimLinks.Rows(i)("tonode"))))
+            frmCorOutMain.DefInstance.netSimLinksSelected.Items.Add(String.Format("({0,4:G},{1,4:G})", netSimLinks.Rows(i)("fromnode"), netSimLinks.Rows(i)("tonode")))
         Next
         For i = 0 To freSimLinks.Rows.Count - 1
-            tempStr = "({0,4:G},{1,4:G})"
-            frmCorOutMain.DefInstance.freSimLinksSelected.Items.Add(CObj(String.Format(tempStr, freSimLinks.Rows(i)("fromnode"), freSimLinks.Rows(i)("tonode"))))
+            frmCorOutMain.DefInstance.freSimLinksSelected.Items.Add(String.Format("({0,4:G},{1,4:G})", freSimLinks.Rows(i)("fromnode"), freSimLinks.Rows(i)("tonode")))
         Next
         netSimLinks.Clear()
         freSimLinks.Clear()
@@ -772,12 +769,12 @@ Module Misc
         rcdSize = 556
         totalSize = rcdSize
 
-        totalSize = totalSize + 2 * nPages(CShort(25), totalIntervals)
-        totalSize = totalSize + 2 * nPages(CShort(100), totalLinks)
-        totalSize = totalSize + 2 * nPages(CShort(20), totalNodes)
-        totalSize = totalSize + 2 * nPages(CShort(284), runNo)
-        totalSize = totalSize + 2 * nPages(CShort(15), totalFreLane)
-        totalSize = totalSize + 2 * nPages(CShort(11), totalNetLane)
+        totalSize = totalSize + 2 * nPages(25, totalIntervals)
+        totalSize = totalSize + 2 * nPages(100, totalLinks)
+        totalSize = totalSize + 2 * nPages(20, totalNodes)
+        totalSize = totalSize + 2 * nPages(284, runNo)
+        totalSize = totalSize + 2 * nPages(15, totalFreLane)
+        totalSize = totalSize + 2 * nPages(11, totalNetLane)
 
         Return totalSize
     End Function
@@ -914,7 +911,7 @@ Module Misc
     End Function
     Public Function existModule(ByRef mName As String) As Boolean ''return true if module exists
         Dim resFileName, aLine As String
-        Dim adp As New OleDbDataAdapter
+        Dim adp As OleDbDataAdapter
         Dim tblData As New DataTable
         adp = New OleDbDataAdapter("select runpath from tblruninfo", dbUtil.dbConn)
         adp.Fill(tblData)
@@ -1055,7 +1052,7 @@ Module Misc
         frmCorOutMain.DefInstance.intervalBox.DataSource = intervalSource
     End Sub
     Public Sub fillLinkBox(ByVal tag As String)
-        Dim temp() As String = tag.Split(CStr(":").ToCharArray)
+        Dim temp() As String = tag.Split(":".ToCharArray)
         Dim cmd As OleDbCommand
         Dim reader As OleDbDataReader
         Dim index As Short
@@ -1092,7 +1089,7 @@ Module Misc
         End Select
     End Sub
     Public Sub fillLaneBox(ByVal tag As String)
-        Dim temp() As String = tag.Split(CStr(":").ToCharArray)
+        Dim temp() As String = tag.Split(":".ToCharArray)
         Dim aString As String
 
         frmCorOutMain.DefInstance.laneGroupBox.Enabled = True
@@ -1381,7 +1378,7 @@ Module Misc
     End Function
     Public Sub popIntervals()
         Dim link As String = CStr(frmCorOutMain.DefInstance.dpBox.Items(0).Tag)
-        Dim temp() As String = link.Split(CStr(":").ToCharArray)
+        Dim temp() As String = link.Split(":".ToCharArray)
         Dim cmd As OleDbCommand
         Dim reader As OleDbDataReader
         Dim timePeriod, fromDuration, toDuration, intervalId As Integer
@@ -1457,7 +1454,7 @@ Module Misc
     End Function
     Private Function caseType(ByVal tbl As String) As Byte ''Return which SQL case will be used (1,2,3)
         Dim link As String = CStr(frmCorOutMain.DefInstance.dpBox.Items(0).Tag)
-        Dim temp() As String = link.Split(CStr(":").ToCharArray)
+        Dim temp() As String = link.Split(":".ToCharArray)
         Dim i As Integer
         Dim adp As OleDbDataAdapter
         Dim dt As New DataTable
@@ -1468,7 +1465,7 @@ Module Misc
             '''compare the remaining col
             For i = 1 To frmCorOutMain.DefInstance.dpBox.Items.Count - 1
                 link = CStr(frmCorOutMain.DefInstance.dpBox.Items(i).Tag)
-                temp = link.Split(CStr(":").ToCharArray)
+                temp = link.Split(":".ToCharArray)
                 If Not existCol(dt, temp(1)) Then
                     dt.Dispose()
                     adp.Dispose()
@@ -1482,7 +1479,7 @@ Module Misc
         Else
             For i = 1 To frmCorOutMain.DefInstance.dpBox.Items.Count - 1
                 link = CStr(frmCorOutMain.DefInstance.dpBox.Items(i).Tag)
-                temp = link.Split(CStr(":").ToCharArray)
+                temp = link.Split(":".ToCharArray)
                 If existCol(dt, temp(1)) Then
                     dt.Dispose()
                     adp.Dispose()
@@ -1537,7 +1534,7 @@ Module Misc
         w.WriteStartElement("Root")
         ''save module name
         w.WriteStartElement("Module")
-        w.WriteString(CStr(frm.dpBox.Items(0).Tag).Split(CStr(":").ToCharArray).GetValue(0))
+        w.WriteString(CStr(frm.dpBox.Items(0).Tag).Split(":".ToCharArray).GetValue(0))
         w.WriteEndElement()
 
         ''save databox info
@@ -1738,9 +1735,9 @@ Module Misc
         childNodes = reportElem.SelectNodes("//DataPoints/dpNodeValue")
         For Each childNode In childNodes
             Dim aItem As New ListViewItem
-            aItem.Text = childNode.InnerText.Split(CStr(";").ToCharArray).GetValue(0).Split(CStr("\").ToCharArray).GetValue(0)
-            aItem.Tag = childNode.InnerText.Split(CStr(";").ToCharArray).GetValue(0).Split(CStr("\").ToCharArray).GetValue(1)
-            aItem.SubItems.Add(CStr(childNode.InnerText.Split(CStr(";").ToCharArray).GetValue(1)))
+            aItem.Text = childNode.InnerText.Split(";".ToCharArray).GetValue(0).Split("\".ToCharArray).GetValue(0)
+            aItem.Tag = childNode.InnerText.Split(";".ToCharArray).GetValue(0).Split("\".ToCharArray).GetValue(1)
+            aItem.SubItems.Add(CStr(childNode.InnerText.Split(";".ToCharArray).GetValue(1)))
             frm.dpBox.Items.Add(aItem)
         Next
 
@@ -1768,8 +1765,8 @@ Module Misc
             childNodes = reportElem.SelectNodes("//Intervals/intervalNodeValue")
             intervalSource = New ArrayList
             For Each childNode In childNodes
-                i = CInt(childNode.InnerText.Split(CStr("\").ToCharArray).GetValue(0))
-                timeOrInt = CBool(childNode.InnerText.Split(CStr("\").ToCharArray).GetValue(1))
+                i = CInt(childNode.InnerText.Split("\".ToCharArray).GetValue(0))
+                timeOrInt = CBool(childNode.InnerText.Split("\".ToCharArray).GetValue(1))
 
                 If timeOrInt Then
                     cmd.Connection = dbUtil.dbConn

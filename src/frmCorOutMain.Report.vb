@@ -1500,7 +1500,7 @@ Partial Public Class frmCorOutMain
                     mDataSheet.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
                     ' The row label comes from dpBox, so a data point with no result rows
                     ' still gets a grid row.
-                    mDataSheet.Text = CStr(dpBox.Items(iDP).Text)
+                    mDataSheet.Text = dpBox.Items(iDP).Text
 
                     For iPer = 0 To intervalBox.Items.Count - 1
                         ' The filter picks rows whose [Data Point] equals the item text and

@@ -4,14 +4,6 @@ Imports System.IO
 Partial Public Class frmCorOutMain
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-#Region "Private Variables"
-
-#End Region
-
 
     Private Sub coroutTree_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles coroutTree.MouseDown
         If (e.Button = MouseButtons.Right) Then
@@ -206,7 +198,6 @@ Partial Public Class frmCorOutMain
                 frmList.DefInstance.ShowDialog()
 
             Case "Add Links"
-                Dim varText, varText1 As Object
                 Dim tableName() As String
 
                 frmList.DefInstance.Text = "Select Links"
@@ -217,10 +208,6 @@ Partial Public Class frmCorOutMain
                 tableName = dpBox.Items(0).SubItems(1).Text.Split("\"c)
 
                 If (tableName(0) = "NETSIM Network") Then
-                    ' The format right-aligns each node number in four characters, e.g. nodes 12
-                    ' and 345 produce "(  12, 345)".
-                    varText = "({0,4:G},{1,4:G})"
-
                     ' Both node columns are read with GetInt32, so the query must return integer
                     ' columns; both branches filter on node numbers below 8000 and differ only in
                     ' the type test.
@@ -228,7 +215,9 @@ Partial Public Class frmCorOutMain
                     Dim oReader As OleDb.OleDbDataReader = ocmd.ExecuteReader()
 
                     While oReader.Read()
-                        frmList.DefInstance.ListBox1.Items.Add(String.Format(varText, oReader.GetInt32(0), oReader.GetInt32(1)))
+                        ' The format right-aligns each node number in four characters, e.g. nodes 12
+                        ' and 345 produce "(  12, 345)".
+                        frmList.DefInstance.ListBox1.Items.Add(String.Format("({0,4:G},{1,4:G})", oReader.GetInt32(0), oReader.GetInt32(1)))
                     End While
 
                     ' The reader is closed and the command disposed before the dialog opens, so
@@ -238,13 +227,11 @@ Partial Public Class frmCorOutMain
 
                 ElseIf (tableName(0) = "FRESIM Network") Then
 
-                    varText1 = "({0,4:G},{1,4:G})"
-
                     Dim ocmd As New OleDb.OleDbCommand("select fromnode, tonode from tblLinkinfo where type<>2 and fromnode<8000 and tonode<8000", dbUtil.dbConn)
                     Dim oReader As OleDb.OleDbDataReader = ocmd.ExecuteReader()
 
                     While oReader.Read()
-                        frmList.DefInstance.ListBox1.Items.Add(String.Format(varText1, oReader.GetInt32(0), oReader.GetInt32(1)))
+                        frmList.DefInstance.ListBox1.Items.Add(String.Format("({0,4:G},{1,4:G})", oReader.GetInt32(0), oReader.GetInt32(1)))
                     End While
 
                     ocmd.Dispose()
@@ -391,8 +378,8 @@ Partial Public Class frmCorOutMain
         ' Remove the item and reinsert the data item. 
         newListBox.Items.Remove(oldItem)
         ' DragEventArgs uses screen coordinates, which is why the point was converted with
-        ' PointToClient; -1 means the drop fell below the last item, so the item is appended.
-        If i = -1 Then
+        ' PointToClient; NoMatches means the drop fell below the last item, so the item is appended.
+        If i = ListBox.NoMatches Then
             newListBox.Items.Add(e.Data.GetData(DataFormats.StringFormat))
         Else
             newListBox.Items.Insert(i, e.Data.GetData(DataFormats.StringFormat))
@@ -561,7 +548,7 @@ Partial Public Class frmCorOutMain
 
         ' Remove the item and reinsert the data item. 
         stemp.Remove(oldIntervalItem)
-        If i = -1 Then
+        If i = ListBox.NoMatches Then
             stemp.Add(oldIntervalItem)
         Else
             stemp.Insert(i, oldIntervalItem)

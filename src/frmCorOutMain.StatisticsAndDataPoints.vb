@@ -5,9 +5,6 @@ Imports System.Drawing.Printing
 Partial Public Class frmCorOutMain
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
     ''' <summary>
     ''' The stats toolbar re-renders the grid for the selected node, using the same tag split as the
     ''' CI and run combo handlers.
@@ -50,7 +47,7 @@ Partial Public Class frmCorOutMain
         ' grid's Item(row, col); every value is followed by CR LF.
         dtTrans = statsGrid.DataSource
         For i = 0 To dtTrans.Rows.Count - 1
-            strTrans = strTrans & statsGrid.Item(i, intCol) & Chr(13) & Chr(10)
+            strTrans = strTrans & statsGrid.Item(i, intCol) & vbCrLf
         Next i
         ' The second argument True lets the clipboard offer the text in compatible formats as
         ' well.
@@ -149,7 +146,7 @@ Partial Public Class frmCorOutMain
         If Not dbOLEread Is Nothing Then
             While dbOLEread.Read()
                 ' Each fetched value goes on its own line, indented by two spaces.
-                frmViewData.DefInstance.RichTextBox1.AppendText(Space(2) & dbOLEread.Item(0) & Chr(13) & Chr(10))
+                frmViewData.DefInstance.RichTextBox1.AppendText(Space(2) & dbOLEread.Item(0) & vbCrLf)
             End While
             dbOLECmd.Dispose()
             dbOLEread.Close()
@@ -310,8 +307,6 @@ Partial Public Class frmCorOutMain
     ''' and then the items are rewritten in the same fixed widths.
     ''' </summary>
     Private Sub sortList(ByVal lbx As ListBox, ByVal sortby As Boolean)
-        Dim strFrm
-
         'convert array of strings to array of longs to be able to sort
         Dim tNodeNum() As Integer
         Dim fNodeNum() As Integer
@@ -339,9 +334,8 @@ Partial Public Class frmCorOutMain
 
         ' The format right-aligns the numbers in widths of 8 and 10, which reproduces the layout
         ' read above, so the list can be sorted again.
-        strFrm = "{0,8:G}{1,10:G}"
         For i = 0 To tNodeNum.Length - 1
-            lbx.Items.Add(String.Format(strFrm, tNodeNum(i), fNodeNum(i)))
+            lbx.Items.Add(String.Format("{0,8:G}{1,10:G}", tNodeNum(i), fNodeNum(i)))
         Next
     End Sub
 
@@ -361,10 +355,7 @@ Partial Public Class frmCorOutMain
     ''' Xor True then flips the value on every later click.
     ''' </summary>
     Private Sub dpButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dpButton.Click
-        Dim testval As Boolean
-        testval = True
-
-        dpButton.Tag = CBool(dpButton.Tag) Xor testval
+        dpButton.Tag = CBool(dpButton.Tag) Xor True
 
         If dpButton.Tag Then
             dpButton.Text = "Row"
@@ -376,10 +367,7 @@ Partial Public Class frmCorOutMain
     ''' Same toggle as dpButton, stored in statButton.Tag.
     ''' </summary>
     Private Sub statButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles statButton.Click
-        Dim testval As Boolean
-        testval = True
-
-        statButton.Tag = CBool(statButton.Tag) Xor testval
+        statButton.Tag = CBool(statButton.Tag) Xor True
 
         If statButton.Tag Then
             statButton.Text = "Row"
@@ -392,10 +380,7 @@ Partial Public Class frmCorOutMain
     ''' Same toggle as dpButton, stored in intervalButton.Tag.
     ''' </summary>
     Private Sub intervalButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles intervalButton.Click
-        Dim testval As Boolean
-        testval = True
-
-        intervalButton.Tag = CBool(intervalButton.Tag) Xor testval
+        intervalButton.Tag = CBool(intervalButton.Tag) Xor True
 
         If intervalButton.Tag Then
             intervalButton.Text = "Row"
@@ -407,10 +392,7 @@ Partial Public Class frmCorOutMain
     ''' Same toggle as dpButton, stored in linkButton.Tag.
     ''' </summary>
     Private Sub linkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles linkButton.Click
-        Dim testval As Boolean
-        testval = True
-
-        linkButton.Tag = CBool(linkButton.Tag) Xor testval
+        linkButton.Tag = CBool(linkButton.Tag) Xor True
 
         If linkButton.Tag Then
             linkButton.Text = "Row"
@@ -453,7 +435,7 @@ Partial Public Class frmCorOutMain
                 itm.Tag = coroutTree.SelectedNode.Tag
                 itm.SubItems.Add(strPrjPhas)
             Else
-                MsgBox("Datapoint you are trying to select is not comparable with the already selected ones" & Chr(13) & Chr(10) & "Or, it is already selected!")
+                MsgBox("Datapoint you are trying to select is not comparable with the already selected ones" & vbCrLf & "Or, it is already selected!")
             End If
         End If
     End Sub
@@ -488,10 +470,7 @@ Partial Public Class frmCorOutMain
 
 
     Private Sub laneButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles laneButton.Click
-        Dim testval As Boolean
-        testval = True
-
-        laneButton.Tag = CBool(laneButton.Tag) Xor testval
+        laneButton.Tag = CBool(laneButton.Tag) Xor True
 
         If laneButton.Tag Then
             laneButton.Text = "Row"

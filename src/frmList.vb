@@ -43,7 +43,7 @@ Public Class frmList
             Case "Add Statistic"
                 If Me.ListBox1.SelectedItems.Count > 0 Then
                     Select Case frmCorOutMain.DefInstance.statBox.FindStringExact(CStr(Me.ListBox1.SelectedItem))
-                        Case -1
+                        Case ListBox.NoMatches
                             frmCorOutMain.DefInstance.statBox.Items.Add(Me.ListBox1.SelectedItem)
                         Case Else
                     End Select
@@ -53,7 +53,7 @@ Public Class frmList
                 If Me.ListBox1.SelectedItems.Count > 0 Then
                     intvals = CType(CType(frmCorOutMain.DefInstance.intervalBox.DataSource, ArrayList).Clone, ArrayList)
                     Select Case frmCorOutMain.DefInstance.intervalBox.FindStringExact(CType(Me.ListBox1.SelectedItem, MiscClasses.IntervalInfo).IntervalDes)
-                        Case -1
+                        Case ListBox.NoMatches
                             intvals.Add(CType(Me.ListBox1.SelectedItem, MiscClasses.IntervalInfo))
                             frmCorOutMain.DefInstance.intervalBox.DataSource = intvals
                             frmCorOutMain.DefInstance.intervalBox.DisplayMember = "IntervalDes"
@@ -65,7 +65,7 @@ Public Class frmList
             Case "Add Lane", "Add Movement"
                 If Me.ListBox1.SelectedItems.Count > 0 Then
                     Select Case frmCorOutMain.DefInstance.laneBox.FindStringExact(CStr(Me.ListBox1.SelectedItem))
-                        Case -1
+                        Case ListBox.NoMatches
                             frmCorOutMain.DefInstance.laneBox.Items.Add(Me.ListBox1.SelectedItem)
                         Case Else
                     End Select
@@ -74,7 +74,7 @@ Public Class frmList
             Case "Add Links", "Add Sections"
                 If Me.ListBox1.SelectedItems.Count > 0 Then
                     Select Case frmCorOutMain.DefInstance.linkBox.FindStringExact(CStr(Me.ListBox1.SelectedItem))
-                        Case -1
+                        Case ListBox.NoMatches
                             frmCorOutMain.DefInstance.linkBox.Items.Add(Me.ListBox1.SelectedItem)
                         Case Else
                     End Select
@@ -89,7 +89,7 @@ Public Class frmList
                 Case "Add Statistic"
                     If Me.ListBox1.SelectedItems.Count > 0 Then
                         Select Case frmCorOutMain.DefInstance.statBox.FindStringExact(CStr(Me.ListBox1.SelectedItem))
-                            Case -1
+                            Case ListBox.NoMatches
                                 frmCorOutMain.DefInstance.statBox.Items.Add(Me.ListBox1.SelectedItem)
                             Case Else
                         End Select
@@ -99,7 +99,7 @@ Public Class frmList
                     If Me.ListBox1.SelectedItems.Count > 0 Then
                         intvals = CType(CType(frmCorOutMain.DefInstance.intervalBox.DataSource, ArrayList).Clone, ArrayList)
                         Select Case frmCorOutMain.DefInstance.intervalBox.FindStringExact(CType(Me.ListBox1.SelectedItem, MiscClasses.IntervalInfo).IntervalDes)
-                            Case -1
+                            Case ListBox.NoMatches
                                 intvals.Add(CType(Me.ListBox1.SelectedItem, MiscClasses.IntervalInfo))
                                 frmCorOutMain.DefInstance.intervalBox.DataSource = intvals
                                 frmCorOutMain.DefInstance.intervalBox.DisplayMember = "IntervalDes"
@@ -111,7 +111,7 @@ Public Class frmList
                 Case "Add Lane", "Add Movement"
                     If Me.ListBox1.SelectedItems.Count > 0 Then
                         Select Case frmCorOutMain.DefInstance.laneBox.FindStringExact(CStr(Me.ListBox1.SelectedItem))
-                            Case -1
+                            Case ListBox.NoMatches
                                 frmCorOutMain.DefInstance.laneBox.Items.Add(Me.ListBox1.SelectedItem)
                             Case Else
                         End Select
@@ -120,7 +120,7 @@ Public Class frmList
                 Case "Add Links", "Add Sections"
                     If Me.ListBox1.SelectedItems.Count > 0 Then
                         Select Case frmCorOutMain.DefInstance.linkBox.FindStringExact(CStr(Me.ListBox1.SelectedItem))
-                            Case -1
+                            Case ListBox.NoMatches
                                 frmCorOutMain.DefInstance.linkBox.Items.Add(Me.ListBox1.SelectedItem)
                             Case Else
                         End Select
@@ -139,7 +139,7 @@ Public Class frmList
                 For mycounter = 0 To Me.ListBox1.Items.Count - 1
                     If Me.ListBox1.GetSelected(mycounter) = True Then
                         Select Case frmCorOutMain.DefInstance.statBox.FindStringExact(CStr(Me.ListBox1.Items(mycounter)))
-                            Case -1
+                            Case ListBox.NoMatches
                                 frmCorOutMain.DefInstance.statBox.Items.Add(Me.ListBox1.Items(mycounter))
                             Case Else
                         End Select
@@ -150,7 +150,7 @@ Public Class frmList
                 inthold = CType(CType(frmCorOutMain.DefInstance.intervalBox.DataSource, ArrayList).Clone, ArrayList)
                 For Each interval In Me.ListBox1.SelectedItems
                     Select Case frmCorOutMain.DefInstance.intervalBox.FindStringExact(interval.IntervalDes)
-                        Case -1
+                        Case ListBox.NoMatches
                             inthold.Add(interval)
                         Case Else
                     End Select
@@ -163,7 +163,7 @@ Public Class frmList
                 For mycounter = 0 To Me.ListBox1.Items.Count - 1
                     If Me.ListBox1.GetSelected(mycounter) = True Then
                         Select Case frmCorOutMain.DefInstance.laneBox.FindStringExact(CStr(Me.ListBox1.Items(mycounter)))
-                            Case -1
+                            Case ListBox.NoMatches
                                 frmCorOutMain.DefInstance.laneBox.Items.Add(Me.ListBox1.Items(mycounter))
                             Case Else
                         End Select
@@ -174,7 +174,7 @@ Public Class frmList
                 For mycounter = 0 To Me.ListBox1.Items.Count - 1
                     If Me.ListBox1.GetSelected(mycounter) = True Then
                         Select Case frmCorOutMain.DefInstance.linkBox.FindStringExact(CStr(Me.ListBox1.Items(mycounter)))
-                            Case -1
+                            Case ListBox.NoMatches
                                 frmCorOutMain.DefInstance.linkBox.Items.Add(Me.ListBox1.Items(mycounter))
                             Case Else
                         End Select

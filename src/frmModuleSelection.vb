@@ -34,8 +34,7 @@ Public Class frmModuleSelection
         End Sub
         Private frm As frmModuleSelection
         Protected Overrides Sub OnItemCheck(ByVal ice As System.Windows.Forms.ItemCheckEventArgs)
-            Dim item As ListViewItem = New ListViewItem
-            item = Me.Items.Item(ice.Index)
+            Dim item As ListViewItem = Me.Items.Item(ice.Index)
 
             ' Forcing NewValue keeps the Base row checked, and the rSize branch is skipped, so
             ' Base's size never leaves the total.
