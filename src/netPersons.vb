@@ -11,23 +11,23 @@ Module netPersons
 	
     Public Sub netPerson()
 		
-		Dim inFLine, intervalLine, rtNumLine As String
+		Dim inFLine, intervalLine, durationLine As String
 		Dim curLine As String
 		Dim intervalId As Integer
-		Dim iRun, numRuns As Integer
-		Dim rtNumRs As DAO.Recordset
+		Dim iRun, numIntervals As Integer
+		Dim rsIntervalInfo As DAO.Recordset
 		Dim netPersonRst As DAO.Recordset
 		Dim maxTotalRuns As Integer
 		
 		'open a recordset of the interval info
-		rtNumRs = dbs.OpenRecordset("Select * from tblIntervalInfo")
-		' RecordCount is only complete after MoveLast, so numRuns is the number of interval rows.
-		rtNumRs.MoveLast()
-		numRuns = rtNumRs.RecordCount
-		rtNumRs.MoveFirst()
+		rsIntervalInfo = dbs.OpenRecordset("Select * from tblIntervalInfo")
+		' RecordCount is only complete after MoveLast, so numIntervals is the number of interval rows.
+		rsIntervalInfo.MoveLast()
+		numIntervals = rsIntervalInfo.RecordCount
+		rsIntervalInfo.MoveFirst()
 		
 		'get the net person records
-		netPersonRst = dbs.OpenRecordset("tblNetPerson", 2)
+		netPersonRst = dbs.OpenRecordset("tblNetPerson", DAO.RecordsetTypeEnum.dbOpenDynaset)
 		
 		'open the input file
 		FileOpen(1, inpFName, OpenMode.Input)
@@ -58,16 +58,16 @@ Module netPersons
 			FileOpen(100, inFLine, OpenMode.Input)
 			
 			'loop through all the intervals
-			For intervalId = 1 To numRuns
+			For intervalId = 1 To numIntervals
 				
 				'get the run template and interval to get the line to search for
-				rtNumLine = Trim(Str(rtNumRs.Fields("Duration").Value))
+				durationLine = Trim(Str(rsIntervalInfo.Fields("Duration").Value))
 				' Two spaces before single-digit periods match the report layout, e.g. TIME PERIOD
 				' 7 against TIME PERIOD 10.
-				If rtNumRs.Fields("TimePeriod").Value < 10 Then
-					intervalLine = "TIME PERIOD  " & Trim(Str(rtNumRs.Fields("TimePeriod").Value))
+				If rsIntervalInfo.Fields("TimePeriod").Value < 10 Then
+					intervalLine = "TIME PERIOD  " & Trim(Str(rsIntervalInfo.Fields("TimePeriod").Value))
 				Else
-					intervalLine = "TIME PERIOD " & Trim(Str(rtNumRs.Fields("TimePeriod").Value))
+					intervalLine = "TIME PERIOD " & Trim(Str(rsIntervalInfo.Fields("TimePeriod").Value))
 				End If
 				
 				Do Until EOF(100)
@@ -75,7 +75,7 @@ Module netPersons
 					curLine = LineInput(100)
 					
 					'determine if this is the right interval
-					If InStr(curLine, rtNumLine) <> 0 And InStr(curLine, intervalLine) <> 0 Then
+					If InStr(curLine, durationLine) <> 0 And InStr(curLine, intervalLine) <> 0 Then
 						'look for Person Movement
 						Do Until EOF(100)
 							curLine = LineInput(100)
@@ -136,7 +136,7 @@ Module netPersons
 				Loop 
 				
 				'move to the next record
-				rtNumRs.MoveNext()
+				rsIntervalInfo.MoveNext()
 			Next intervalId
 			
 			'close the output file
@@ -147,12 +147,12 @@ Module netPersons
 			frmCorOutMain.DefInstance.prgBar1.Refresh()
 			iRun = iRun + 1
 			' Rewinds the intervals for the next report.
-			rtNumRs.MoveFirst()
+			rsIntervalInfo.MoveFirst()
 		Loop 
 		'close the input file
 		FileClose(1)
 		
-		rtNumRs.Close()
+		rsIntervalInfo.Close()
 		netPersonRst.Close()
 	End Sub
 End Module

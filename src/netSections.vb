@@ -12,24 +12,24 @@ Module netSections
 	
     Public Sub netSection()
 		
-		Dim inFLine, intervalLine, rtNumLine As String
+		Dim inFLine, intervalLine, durationLine As String
 		Dim curLine As String
 		Dim intervalId As Integer
-		Dim iRun, numRuns As Integer
-		Dim rtNumRs As DAO.Recordset
+		Dim iRun, numIntervals As Integer
+		Dim rsIntervalInfo As DAO.Recordset
 		Dim netSectionRst As DAO.Recordset
 		Dim maxTotalRuns As Integer
 		
 		'open a recordset of the interval info
-		rtNumRs = dbs.OpenRecordset("Select * from tblIntervalInfo")
+		rsIntervalInfo = dbs.OpenRecordset("Select * from tblIntervalInfo")
 		' MoveLast makes DAO count every row, so RecordCount gives the number of intervals to look
 		' for in each report, and MoveFirst then rewinds to the first one.
-		rtNumRs.MoveLast()
-		numRuns = rtNumRs.RecordCount
-		rtNumRs.MoveFirst()
+		rsIntervalInfo.MoveLast()
+		numIntervals = rsIntervalInfo.RecordCount
+		rsIntervalInfo.MoveFirst()
 		
 		'get the net section records
-		netSectionRst = dbs.OpenRecordset("tblNetSection", 2)
+		netSectionRst = dbs.OpenRecordset("tblNetSection", DAO.RecordsetTypeEnum.dbOpenDynaset)
 		
 		'open the input file
 		FileOpen(1, inpFName, OpenMode.Input)
@@ -62,17 +62,17 @@ Module netSections
 			FileOpen(100, inFLine, OpenMode.Input)
 			
 			'loop through all the intervals
-			For intervalId = 1 To numRuns
+			For intervalId = 1 To numIntervals
 				
 				'get the run template and interval to get the line to search for
-				rtNumLine = Trim(Str(rtNumRs.Fields("Duration").Value))
+				durationLine = Trim(Str(rsIntervalInfo.Fields("Duration").Value))
 				' Single-digit periods get two spaces so the search text lines up with the report,
 				' e.g. period 3 gives TIME PERIOD  3 and period 12 gives TIME PERIOD 12; a header
 				' line must contain both this text and the duration text.
-				If rtNumRs.Fields("TimePeriod").Value < 10 Then
-					intervalLine = "TIME PERIOD  " & Trim(Str(rtNumRs.Fields("TimePeriod").Value))
+				If rsIntervalInfo.Fields("TimePeriod").Value < 10 Then
+					intervalLine = "TIME PERIOD  " & Trim(Str(rsIntervalInfo.Fields("TimePeriod").Value))
 				Else
-					intervalLine = "TIME PERIOD " & Trim(Str(rtNumRs.Fields("TimePeriod").Value))
+					intervalLine = "TIME PERIOD " & Trim(Str(rsIntervalInfo.Fields("TimePeriod").Value))
 				End If
 				
 				' If the header is never found, this reads to end of file and every later interval
@@ -82,7 +82,7 @@ Module netSections
 					curLine = LineInput(100)
 					
 					'determine if this is the right interval
-					If InStr(curLine, rtNumLine) <> 0 And InStr(curLine, intervalLine) <> 0 Then
+					If InStr(curLine, durationLine) <> 0 And InStr(curLine, intervalLine) <> 0 Then
 						
 						'look for Roadway Section
 						Do Until EOF(100)
@@ -155,7 +155,7 @@ Module netSections
 				Loop 
 				
 				'move to the next record
-				rtNumRs.MoveNext()
+				rsIntervalInfo.MoveNext()
 			Next intervalId
 			
 			'close the output file
@@ -167,12 +167,12 @@ Module netSections
 			frmCorOutMain.DefInstance.prgBar1.Refresh()
 			iRun = iRun + 1
 			' Rewinds the intervals so the next report is searched for all of them again.
-			rtNumRs.MoveFirst()
+			rsIntervalInfo.MoveFirst()
 		Loop 
 		'close the input file
 		FileClose(1)
 		
-		rtNumRs.Close()
+		rsIntervalInfo.Close()
 		netSectionRst.Close()
 	End Sub
 End Module

@@ -19,7 +19,7 @@ Module netsimNetworks
         ' written to IntervalId.
         Dim tp, i, TP1 As Integer
         Dim rs As DAO.Recordset
-        Dim rs1 As DAO.Recordset
+        Dim rsNetsimNetwork As DAO.Recordset
 
         'find the number of times each qry is to be run (number of intervals)
         rs = dbs.OpenRecordset("Select * from tblIntervalInfo")
@@ -31,7 +31,7 @@ Module netsimNetworks
         rs.MoveFirst()
 
         'open recordset to output data ps
-        rs1 = dbs.OpenRecordset("tblNetsimNetwork", DAO.RecordsetTypeEnum.dbOpenDynaset)
+        rsNetsimNetwork = dbs.OpenRecordset("tblNetsimNetwork", DAO.RecordsetTypeEnum.dbOpenDynaset)
 
         ' File number 1 stays open for the whole loop, with one run per line, while file number
         ' 100 is reused for each run's report in turn.
@@ -92,7 +92,7 @@ Module netsimNetworks
                             ' shift in the report layout moves every value, and a blank field
                             ' makes CSng fail.
                             If InStr(checkPdLine, "0SUBNETWORK") <> 0 Then
-                                With rs1
+                                With rsNetsimNetwork
                                     .AddNew()
                                     .Fields("RunId").Value = i
                                     .Fields("IntervalId").Value = TP1
@@ -242,7 +242,7 @@ Module netsimNetworks
 
         ' Both recordsets are closed only after every run has been read.
         rs.Close()
-        rs1.Close()
+        rsNetsimNetwork.Close()
     End Sub
     ''' <summary>
     ''' Works like netsimNetwork but reads each period's "SPECIFIC NETSIM STATISTICS" section into
@@ -254,7 +254,7 @@ Module netsimNetworks
 
         'Copy network records to tblNetSpecificNetwork
         Dim varString, timePdLine, checkPdLine As String
-        Dim tp, maxRunNo, j, TP1 As Integer
+        Dim tp, maxRunNo, RunNo, TP1 As Integer
         Dim rs, RsNet As DAO.Recordset
 
 
@@ -280,8 +280,8 @@ Module netsimNetworks
 
         FileOpen(1, inpFName, OpenMode.Input)
 
-        'j is used as runNo in tblNetSpecificNetwork
-        j = 1
+        'RunNo is written as RunId in tblNetSpecificNetwork
+        RunNo = 1
 
 
         ' Bounds the progress bar just as maxrunno does in netsimNetwork, so the run list must not
@@ -324,7 +324,7 @@ Module netsimNetworks
                             If InStr(checkPdLine, "0SUBNETWORK") <> 0 Then
                                 With RsNet
                                     .AddNew()
-                                    .Fields("RunId").Value = j
+                                    .Fields("RunId").Value = RunNo
                                     .Fields("IntervalId").Value = rs.Fields("TimePeriod").Value
                                     .Fields("VehMiles").Value = CSng(Trim(Mid(checkPdLine, 13, 8)))
                                     .Fields("VehTrips").Value = CSng(Trim(Mid(checkPdLine, 21, 6)))
@@ -399,13 +399,13 @@ Module netsimNetworks
             FileClose(100)
 
             'traffic progress bar
-            frmCorOutMain.DefInstance.prgCaption.Text = "NetSpecificNetwork: " & Str(CInt((j / maxRunNo) * 100)) & "% completed"
+            frmCorOutMain.DefInstance.prgCaption.Text = "NetSpecificNetwork: " & Str(CInt((RunNo / maxRunNo) * 100)) & "% completed"
             ' Same progress scheme as netsimNetwork, e.g. run 3 of 12 gives 25%.
-            frmCorOutMain.DefInstance.prgBar1.Value = j
+            frmCorOutMain.DefInstance.prgBar1.Value = RunNo
             frmCorOutMain.DefInstance.prgCaption.Refresh()
             frmCorOutMain.DefInstance.prgBar1.Refresh()
             'columns increment by one after each run
-            j = j + 1
+            RunNo = RunNo + 1
             ' Rewinds the period rows for the next run.
             rs.MoveFirst()
         Loop
